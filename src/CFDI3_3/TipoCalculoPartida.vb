@@ -1,0 +1,14 @@
+Namespace CFDI3_3
+''' <summary>
+''' Numbering starts at 1, so an unset value of 0 matches no member.
+''' </summary>
+Public Enum TipoCalculoPartida
+    PARTIDA = 1
+    IEPS_GASOLINA = 2
+    IEPS_GASOLINA_MAGNA = 3
+    IEPS_GASOLINA_PREMIUM = 4
+    IEPS_GASOLINA_DIESEL = 5
+    IEPS_TABACO = 6
+    FACT_GLOBAL = 7
+End Enum
+End Namespace
