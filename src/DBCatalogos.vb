@@ -103,7 +103,7 @@ Partial Public Class DBCatalogos
         If regresa Is Nothing Then
             regresa = Utilities.XmlTable2List(Of c_ClaveUnidad)(Utilities.XmlCatalogsPath & "c_ClaveUnidad.xml")
             If regresa.Count > 0 Then
-                regresa = (From d As c_ClaveUnidad In regresa Where Utilerias.ParsearFechaCatalogo(d.Fecha_de_inicio_de_vigencia) <= Now).ToList
+                regresa = (From d As c_ClaveUnidad In regresa Where Utilities.ParsearFechaCatalogo(d.Fecha_de_inicio_de_vigencia) <= Now).ToList
 
 
                 CacheLocal.Agregar("c_ClaveUnidad", regresa, Utilities.Minutes2KeepObjectsInCache)

@@ -653,7 +653,11 @@ Public Class Utilities
     Public Shared ReadOnly Property InternetIsAvailable() As Boolean
         Get
             Dim i As Integer = 0
-            Return InternetGetConnectedState(i, 0)
+            Try
+                Return InternetGetConnectedState(i, 0)
+            Catch ex As DllNotFoundException
+                Return Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable()
+            End Try
         End Get
     End Property
 
@@ -1351,6 +1355,72 @@ Public Class Utilities
             glob.UnlockBundle(CHILKAT_BUNDLE_UNLOCK_CODE)
             Return glob.LastMethodSuccess
         End Using
+    End Function
+
+    ''' <summary>
+    ''' Muestra un mensaje al usuario; desde un hilo de trabajo lo pasa al hilo de la interfaz.
+    ''' </summary>
+    Public Shared Sub MostrarMensaje(msg As String)
+        Dim frm As Form = If(Application.OpenForms.Count > 0, Application.OpenForms(0), Nothing)
+        If frm IsNot Nothing AndAlso frm.InvokeRequired Then
+            frm.Invoke(New Action(Of String)(AddressOf MostrarMensaje), msg)
+        Else
+            MessageBox.Show(CStr2(msg), "¡Notificación!", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Lee una entrada de ConfigFile; una clave o un archivo que no existen se leen como "".
+    ''' </summary>
+    Public Shared Function LeerEntradaConfig(key As String) As String
+        If Not File.Exists(ConfigFile) Then Return ESTR
+        Dim entrada = XDocument.Load(ConfigFile).Root.Elements("add").FirstOrDefault(Function(x) CStr(x.Attribute("key")) = key)
+        Return If(entrada Is Nothing, ESTR, CStr2(CStr(entrada.Attribute("value"))))
+    End Function
+
+    ''' <summary>
+    ''' Agrega o reemplaza una entrada de ConfigFile.
+    ''' </summary>
+    Public Shared Sub AgregarEntradaConfig(key As String, value As String)
+        Dim doc As XDocument = If(File.Exists(ConfigFile), XDocument.Load(ConfigFile), New XDocument(New XElement("configuracion")))
+        Dim entrada = doc.Root.Elements("add").FirstOrDefault(Function(x) CStr(x.Attribute("key")) = key)
+        If entrada Is Nothing Then
+            entrada = New XElement("add", New XAttribute("key", key))
+            doc.Root.Add(entrada)
+        End If
+        entrada.SetAttributeValue("value", CStr2(value))
+        doc.Save(ConfigFile)
+    End Sub
+
+    ''' <summary>
+    ''' Nombre de archivo, sin extensión, para un CFDI 3.3 o 4.0: Serie y Folio del comprobante y el
+    ''' UUID de su timbre ("A123_uuid"); sin Serie ni Folio, solo el UUID. Sin timbre usa el UUID dado.
+    ''' </summary>
+    Public Shared Function ObtenerNombreArchivo(doc As XmlDocument, uuid As String) As String
+        Dim raiz As XmlElement = doc.DocumentElement
+        Dim tfd As XmlNodeList = doc.GetElementsByTagName("TimbreFiscalDigital", "http://www.sat.gob.mx/TimbreFiscalDigital")
+        If tfd.Count > 0 AndAlso CStr2(CType(tfd(0), XmlElement).GetAttribute("UUID")) <> ESTR Then
+            uuid = CType(tfd(0), XmlElement).GetAttribute("UUID")
+        End If
+        Dim nombre As String = ESTR
+        If raiz IsNot Nothing Then nombre = raiz.GetAttribute("Serie") & raiz.GetAttribute("Folio")
+        If nombre <> ESTR Then nombre &= "_"
+        nombre &= uuid
+        For Each ch As Char In Path.GetInvalidFileNameChars()
+            nombre = nombre.Replace(ch, "_"c)
+        Next
+        Return nombre
+    End Function
+
+    ''' <summary>
+    ''' Convierte una fecha de los catálogos del SAT ("2017-01-01", "01/01/2017"); vacía es Date.MinValue.
+    ''' </summary>
+    Public Shared Function ParsearFechaCatalogo(text As String) As Date
+        If CStr2(text).Trim = ESTR Then Return Date.MinValue
+        Dim formatos As String() = {"yyyy-MM-dd", "yyyy-MM-ddTHH:mm:ss", "dd/MM/yyyy", "d/M/yyyy", "dd/MM/yyyy HH:mm:ss", "d/M/yyyy H:mm:ss"}
+        Dim fecha As Date
+        If Date.TryParseExact(text.Trim, formatos, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, fecha) Then Return fecha
+        Return Date.Parse(text, Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Public Shared Sub CreatePaths()

@@ -10,7 +10,7 @@ Public Class frmLogin
     Private Sub frmLogin_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' The match is case-sensitive. Any other brand value keeps the designer defaults for the
         ' icon, images and colours.
-        Select Case Utilerias.Marca
+        Select Case Utilities.Marca
             Case "FL"
                 Me.BackgroundImage = My.Resources.backgroundLoginFL
                 pbTextoLogo.Image = My.Resources.textoLogoFL
@@ -104,7 +104,7 @@ Public Class frmLogin
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Catch ex As Exception
-            Utilerias.MostrarMensaje(ex.Message)
+            Utilities.MostrarMensaje(ex.Message)
         End Try
     End Sub
 End Class

@@ -116,6 +116,7 @@ Public Class frmMain
 
     Private Sub frmMain_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Try
+            CreatePaths()
             InitFolders()
             Dim versionAux As Decimal = 0
             Dim fechaWeb As Date = New Date(1900, 1, 1, 0, 0, 0)
