@@ -18,15 +18,6 @@ Imports CALNOFEN.DescargaDesk.CFDI4_0
 
 Partial Public Class PDF40
 
-    ''' <summary>
-    ''' Bit mask combining iTextSharp's TOP(1), BOTTOM(2), LEFT(4) and RIGHT(8) border flags:
-    ''' 1+2+4+8 = 15 draws all four sides of a cell, and 0 draws none.
-    ''' </summary>
-    Const ALLBORDERS As Integer = &HF ' 1111
-    ''' <summary>
-    ''' Used as the width of the last concepts column, which holds the multi-line Determinados text.
-    ''' </summary>
-    Const VERTICAL_NON_PRINTABLE_ZONE As Single = 90
 
 #Region "CP 3.0"
 

@@ -10,11 +10,6 @@ Imports System.Drawing.Color
 
 Partial Public Class PDF40
 
-    ''' <summary>
-    ''' Sum of the four side flags, so the range check below accepts any combination of sides (0 to
-    ''' 15).
-    ''' </summary>
-    Private Const ALLBORDERS As Integer = Rectangle.LEFT_BORDER + Rectangle.BOTTOM_BORDER + Rectangle.TOP_BORDER + Rectangle.RIGHT_BORDER
 
     ''' <summary>
     ''' Builds one table cell, replacing out-of-range or empty arguments with defaults.

@@ -132,14 +132,14 @@ Partial Public Class PDF40
                         ' the footer keeps full opacity.
                         .SetGState(g)
 
-                        .SetColorFill(iTextSharp.text.Color.RED)
+                        .SetColorFill(BaseColor.Red)
                         .SetFontAndSize(_FontB, 100)
                     Else
                         Dim g As New PdfGState()
                         g.FillOpacity = 0.4F
                         .SetGState(g)
 
-                        .SetColorFill(iTextSharp.text.Color.DARK_GRAY)
+                        .SetColorFill(BaseColor.DarkGray)
                         .SetFontAndSize(_FontB, 100)
                     End If
 

@@ -7,15 +7,6 @@ Imports System.Net.Mail
 
 Partial Public Class PDF40
 
-    Private Property TblHeaderHeight As Single
-    Private Property TblEtiquetasPersonalizadasHeight As Single
-
-
-#Region "Propiedades que se Interpretan"
-    Public Property PDFLayout As InfoFormatoPDF
-    Public Property Logo As Byte()
-    Public Property Lang As LangSel
-#End Region
 
 
 #Region "Header"

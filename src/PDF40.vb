@@ -302,7 +302,7 @@ Partial Public Class PDF40
 
     End Sub
 
-    Private Function GetColor(ByVal htmlColor As String) As iTextSharp.text.Color
+    Private Function GetColor(ByVal htmlColor As String) As BaseColor
 
         Dim httpColor As String = htmlColor
 
@@ -316,7 +316,7 @@ Partial Public Class PDF40
         ' Only the last six characters are tested as hex digits.
         If Not Regex.IsMatch(Utilities.Right2(httpColor, 6), "^[a-fA-F0-9]+$") Then Throw New Exception("HTML Color inválido.")
 
-        Return New iTextSharp.text.Color(System.Drawing.ColorTranslator.FromHtml(httpColor))
+        Return New BaseColor(System.Drawing.ColorTranslator.FromHtml(httpColor))
 
     End Function
 
