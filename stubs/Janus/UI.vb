@@ -6,17 +6,14 @@ Namespace Janus.Windows.UI
         Transparent
         Semitransparent
     End Enum
-
     Public Enum Appearance
         Office3D
         FlatBorderless
     End Enum
-
     Public Enum BackgroundGradientMode
         None
         ForwardDiagonal
     End Enum
-
     Public Enum BackgroundImageDrawMode
         Tile = 1 ' 0 (unnamed) = the control's own BackgroundImageLayout
     End Enum
