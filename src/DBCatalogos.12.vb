@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Partial Public Class DBCatalogos
 '******************************************************************************************************************************
 'FECHA CREACIÓN: 26 ENE 2018
@@ -20,10 +21,10 @@ Shared Function TipoIncapacidad(selected As String) As c_TipoIncapacidad
 
     ' A single lookup still loads the full catalog and filters it in memory.
     Dim Lista As List(Of c_TipoIncapacidad) = ExecuteLista(Of c_TipoIncapacidad)("Select * from c_TipoIncapacidad")
-    ' Find returns the first item whose xv equals the converted argument, or the default of
+    ' Find returns the first item whose c_TipoIncapacidad equals the converted argument, or the default of
     ' c_TipoIncapacidad when none matches. Later duplicates are never returned. CStr2 is evaluated
     ' once per item.
-    Return Lista.Find(Function(x) x.xv = CStr2(selected, ""))
+    Return Lista.Find(Function(x) x.c_TipoIncapacidad = CStr2(selected, ""))
 
 End Function
 
@@ -46,9 +47,8 @@ End Function
 Shared Function TipoInmueble(selected As String) As c_TipoInmueble
 
     Dim Lista As List(Of c_TipoInmueble) = ExecuteLista(Of c_TipoInmueble)("Select * from c_TipoInmueble")
-    ' This catalog matches on ya. Each lookup must keep the member that belongs to its own
-    ' catalog.
-    Return Lista.Find(Function(x) x.ya = CStr2(selected, ""))
+    ' This catalog matches on c_TipoInmueble.
+    Return Lista.Find(Function(x) x.c_TipoInmueble = CStr2(selected, ""))
 
 End Function
 
@@ -71,8 +71,8 @@ End Function
 Shared Function TipoJornada(selected As String) As c_TipoJornada
 
     Dim Lista As List(Of c_TipoJornada) = ExecuteLista(Of c_TipoJornada)("Select * from c_TipoJornada")
-    ' Same pattern on xw. A missing code gives the type's default instead of an error.
-    Return Lista.Find(Function(x) x.xw = CStr2(selected, ""))
+    ' Same pattern on c_TipoJornada. A missing code gives the type's default instead of an error.
+    Return Lista.Find(Function(x) x.c_TipoJornada = CStr2(selected, ""))
 
 End Function
 
@@ -95,8 +95,8 @@ End Function
 Shared Function TipoNomina(selected As String) As c_TipoNomina
 
     Dim Lista As List(Of c_TipoNomina) = ExecuteLista(Of c_TipoNomina)("Select * from c_TipoNomina")
-    ' Same pattern on xx, with a full table read per call.
-    Return Lista.Find(Function(x) x.xx = CStr2(selected, ""))
+    ' Same pattern on c_TipoNomina, with a full table read per call.
+    Return Lista.Find(Function(x) x.c_TipoNomina = CStr2(selected, ""))
 
 End Function
 
@@ -119,8 +119,8 @@ End Function
 Shared Function TipoOperacion(selected As String) As c_TipoOperacion
 
     Dim Lista As List(Of c_TipoOperacion) = ExecuteLista(Of c_TipoOperacion)("Select * from c_TipoOperacion")
-    ' Same pattern on wx, and the first match wins.
-    Return Lista.Find(Function(x) x.wx = CStr2(selected, ""))
+    ' Same pattern on c_TipoOperacion, and the first match wins.
+    Return Lista.Find(Function(x) x.c_TipoOperacion = CStr2(selected, ""))
 
 End Function
 
@@ -137,5 +137,16 @@ Shared Function TipoOrigenRetencion() As List(Of c_RetencionesOrigen)
     Dim Lista As List(Of c_RetencionesOrigen) = ExecuteLista(Of c_RetencionesOrigen)("Select * from c_RetencionesOrigen")
     Return Lista
 
+End Function
+
+Class c_RetencionesOrigen
+End Class
+
+' Reads a whole catalog table from the database named by the "Catalogos" connection string.
+Private Shared Function ExecuteLista(Of T As New)(sql As String) As List(Of T)
+    Using cn As New SqlConnection(System.Configuration.ConfigurationManager.ConnectionStrings("Catalogos").ConnectionString), da As New SqlDataAdapter(sql, cn), dt As New DataTable
+        da.Fill(dt)
+        Return Utilities.DataTable2List(Of T)(dt)
+    End Using
 End Function
 End Class

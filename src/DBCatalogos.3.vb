@@ -86,7 +86,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Aduana = lista.Find( _
          Function(p As c_Aduana) _
-             p.Aduana.ToLower = c_Aduana.Trim.ToLower)
+             p.c_Aduana.ToLower = c_Aduana.Trim.ToLower)
 
         Return objeto
     End Function
@@ -96,7 +96,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Banco = lista.Find( _
             Function(p As c_Banco) _
-                p.Banco.ToLower = c_Banco.Trim.ToLower)
+                p.c_Banco.ToLower = c_Banco.Trim.ToLower)
 
         Return objeto
     End Function
@@ -106,7 +106,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_CaracteristicaDeObra = lista.Find( _
             Function(p As c_CaracteristicaDeObra) _
-                p.CaracteristicaDeObraoPieza.ToLower = c_CaracteristicaDeObra.Trim.ToLower)
+                p.c_CaracteristicaDeObra.ToLower = c_CaracteristicaDeObra.Trim.ToLower)
 
         Return objeto
     End Function
@@ -116,7 +116,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_ClavePedimento = lista.Find( _
             Function(p As c_ClavePedimento) _
-                p.ClavePedimento.ToLower = c_ClavePedimento.Trim.ToLower)
+                p.c_ClavePedimento.ToLower = c_ClavePedimento.Trim.ToLower)
 
         Return objeto
     End Function
@@ -136,7 +136,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_TipoSerie = lista.Find( _
             Function(p As c_TipoSerie) _
-                p.TipoSerie.ToLower = c_TipoSerie.Trim.ToLower)
+                p.c_TipoSerie.ToLower = c_TipoSerie.Trim.ToLower)
 
         Return objeto
     End Function
@@ -147,7 +147,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_ClaveProdServ = lista.Find( _
             Function(p As c_ClaveProdServ) _
-                p.ClaveProdServ.ToLower = c_ClaveProdServ.Trim.ToLower)
+                p.c_ClaveProdServ.ToLower = c_ClaveProdServ.Trim.ToLower)
 
         Return objeto
     End Function
@@ -171,7 +171,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_ClaveUnidad = lista.Find( _
             Function(p As c_ClaveUnidad) _
-                p.ClaveUnidad.ToLower = c_ClaveUnidad.Trim.ToLower)
+                p.c_ClaveUnidad.ToLower = c_ClaveUnidad.Trim.ToLower)
 
         Return objeto
     End Function
@@ -191,7 +191,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_CodigoPostal = lista.Find( _
             Function(p As c_CodigoPostal) _
-                p.CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower)
+                p.c_CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower)
 
         Return objeto
     End Function
@@ -205,7 +205,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_CodigoPostal = lista.Find( _
             Function(p As c_CodigoPostal) _
-                p.CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower And p.Estado.ToLower = c_Estado.Trim.ToLower And p.Municipio.ToLower = c_Municipio.Trim.ToLower)
+                p.c_CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower And p.c_Estado.ToLower = c_Estado.Trim.ToLower And p.c_Municipio.ToLower = c_Municipio.Trim.ToLower)
 
         Return objeto
     End Function
@@ -219,8 +219,8 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_CodigoPostal = lista.Find( _
             Function(p As c_CodigoPostal) _
-                p.CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower And p.Estado.ToLower = c_Estado.Trim.ToLower And
-                p.Municipio.ToLower = c_Municipio.Trim.ToLower And p.Localidad.ToLower = c_Localidad.Trim.ToLower)
+                p.c_CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower And p.c_Estado.ToLower = c_Estado.Trim.ToLower And
+                p.c_Municipio.ToLower = c_Municipio.Trim.ToLower And p.c_Localidad.ToLower = c_Localidad.Trim.ToLower)
 
         Return objeto
     End Function
@@ -230,7 +230,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Colonia = lista.Find( _
             Function(p As c_Colonia) _
-                p.Colonia.ToLower = c_Colonia.Trim.ToLower)
+                p.c_Colonia.ToLower = c_Colonia.Trim.ToLower)
 
         Return objeto
     End Function
@@ -240,7 +240,7 @@ Partial Public Class DBCatalogos
 
         ' Both the colonia code and the postal code must match. The colonia code alone is not
         ' unique across postal codes, so the one-argument overload returns whichever comes first.
-        Dim objeto As c_Colonia = lista.Find(Function(p As c_Colonia) p.Colonia.ToLower = c_Colonia.Trim.ToLower And p.CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower)
+        Dim objeto As c_Colonia = lista.Find(Function(p As c_Colonia) p.c_Colonia.ToLower = c_Colonia.Trim.ToLower And p.c_CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower)
 
         Return objeto
     End Function
@@ -254,7 +254,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Colonia = lista.Find( _
             Function(p As c_Colonia) _
-                p.CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower)
+                p.c_CodigoPostal.ToLower = c_CodigoPostal.Trim.ToLower)
 
         Return objeto
     End Function
@@ -264,7 +264,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_TipoDeduccion = lista.Find( _
             Function(p As c_TipoDeduccion) _
-                p.TipoDeduccion.ToLower = c_TipoDeduccion.Trim.ToLower)
+                p.c_TipoDeduccion.ToLower = c_TipoDeduccion.Trim.ToLower)
 
         Return objeto
     End Function
@@ -274,7 +274,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Estado = lista.Find( _
             Function(p As c_Estado) _
-                p.Estado.ToLower = c_Estado.Trim.ToLower)
+                p.c_Estado.ToLower = c_Estado.Trim.ToLower)
 
         Return objeto
     End Function
@@ -286,7 +286,7 @@ Partial Public Class DBCatalogos
         ' codes from different countries.
         Dim objeto As c_Estado = lista.Find( _
             Function(p As c_Estado) _
-                p.Estado.ToLower = c_Estado.Trim.ToLower And p.Pais.ToLower = c_Pais.Trim.ToLower)
+                p.c_Estado.ToLower = c_Estado.Trim.ToLower And p.c_Pais.ToLower = c_Pais.Trim.ToLower)
 
         Return objeto
     End Function
@@ -296,7 +296,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_EntidadAmbito = lista.Find( _
             Function(p As c_EntidadAmbito) _
-                p.EntidadAmbito.ToLower = c_EntidadAmbito.Trim.ToLower)
+                p.c_EntidadAmbito.ToLower = c_EntidadAmbito.Trim.ToLower)
 
         Return objeto
     End Function
@@ -306,7 +306,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_FraccionArancelaria = lista.Find( _
             Function(p As c_FraccionArancelaria) _
-                p.FraccionArancelaria.ToLower = c_FraccionArancelaria.Trim.ToLower)
+                p.c_FraccionArancelaria.ToLower = c_FraccionArancelaria.Trim.ToLower)
 
         Return objeto
     End Function
@@ -318,7 +318,7 @@ Partial Public Class DBCatalogos
         ' the unit.
         Dim objeto As c_FraccionArancelaria = lista.Find( _
             Function(p As c_FraccionArancelaria) _
-                p.FraccionArancelaria.ToLower = c_FraccionArancelaria.Trim.ToLower And p.UnidadMedida.ToLower = unidadDeMedida.Trim.ToLower)
+                p.c_FraccionArancelaria.ToLower = c_FraccionArancelaria.Trim.ToLower And p.Unidad_de_Medida.ToLower = unidadDeMedida.Trim.ToLower)
 
         Return objeto
     End Function
@@ -328,7 +328,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_FormaPago = lista.Find( _
             Function(p As c_FormaPago) _
-                p.FormaPago.ToLower = c_FormaPago.Trim.ToLower)
+                p.c_FormaPago.ToLower = c_FormaPago.Trim.ToLower)
 
         Return objeto
     End Function
@@ -342,7 +342,7 @@ Partial Public Class DBCatalogos
         Dim lista As List(Of c_INCOTERM) = GetIncoTerms()
         Dim objeto As c_INCOTERM = lista.Find( _
             Function(p As c_INCOTERM) _
-                p.INCOTERM.ToLower = c_IncoTerm.Trim.ToLower)
+                p.c_INCOTERM.ToLower = c_IncoTerm.Trim.ToLower)
         Return objeto
     End Function
 
@@ -351,7 +351,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Impuesto = lista.Find( _
             Function(p As c_Impuesto) _
-                p.Impuesto.ToLower = c_Impuesto.Trim.ToLower)
+                p.c_Impuesto.ToLower = c_Impuesto.Trim.ToLower)
 
         Return objeto
     End Function
@@ -361,7 +361,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Localidad = lista.Find( _
             Function(p As c_Localidad) _
-                p.Localidad.ToLower = c_Localidad.Trim.ToLower)
+                p.c_Localidad.ToLower = c_Localidad.Trim.ToLower)
 
         Return objeto
     End Function
@@ -372,7 +372,7 @@ Partial Public Class DBCatalogos
         ' The locality code is matched within the given state.
         Dim objeto As c_Localidad = lista.Find( _
             Function(p As c_Localidad) _
-                p.Localidad.ToLower = c_Localidad.Trim.ToLower And p.Estado.ToLower = c_Estado.Trim.ToLower)
+                p.c_Localidad.ToLower = c_Localidad.Trim.ToLower And p.c_Estado.ToLower = c_Estado.Trim.ToLower)
 
         Return objeto
     End Function
@@ -382,7 +382,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_MetodoPago = lista.Find( _
             Function(p As c_MetodoPago) _
-                p.MetodoPago.ToLower = c_MetodoPago.Trim.ToLower)
+                p.c_MetodoPago.ToLower = c_MetodoPago.Trim.ToLower)
 
         Return objeto
     End Function
@@ -392,7 +392,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_MetodoPagoContabilidad = lista.Find( _
             Function(p As c_MetodoPagoContabilidad) _
-                p.MetodoPago.ToLower = c_MetodoPagoContabilidad.Trim.ToLower)
+                p.c_MetodoPagoContabilidad.ToLower = c_MetodoPagoContabilidad.Trim.ToLower)
 
         Return objeto
     End Function
@@ -402,7 +402,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Moneda = lista.Find( _
             Function(p As c_Moneda) _
-                p.Moneda.ToLower = c_Moneda.Trim.ToLower)
+                p.c_Moneda.ToLower = c_Moneda.Trim.ToLower)
 
         Return objeto
     End Function
@@ -412,7 +412,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_MotivoTraslado = lista.Find( _
             Function(p As c_MotivoTraslado) _
-                p.MotivoTraslado.ToLower = c_MotivoTraslado.Trim.ToLower)
+                p.c_MotivoTraslado.ToLower = c_MotivoTraslado.Trim.ToLower)
 
         Return objeto
     End Function
@@ -422,7 +422,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Municipio = lista.Find( _
             Function(p As c_Municipio) _
-                p.Municipio.ToLower = c_Municipio.Trim.ToLower)
+                p.c_Municipio.ToLower = c_Municipio.Trim.ToLower)
 
         Return objeto
     End Function
@@ -433,7 +433,7 @@ Partial Public Class DBCatalogos
         ' The municipality code is matched within the given state.
         Dim objeto As c_Municipio = lista.Find( _
             Function(p As c_Municipio) _
-                p.Municipio.ToLower = c_Municipio.Trim.ToLower And p.Estado.ToLower = c_Estado.Trim.ToLower)
+                p.c_Municipio.ToLower = c_Municipio.Trim.ToLower And p.c_Estado.ToLower = c_Estado.Trim.ToLower)
 
         Return objeto
     End Function
@@ -446,7 +446,7 @@ Partial Public Class DBCatalogos
         ' is trimmed before comparing.
         Dim objeto As c_NumPedimentoAduana = lista.Find( _
             Function(p As c_NumPedimentoAduana) _
-                p.PatenteAduanal.ToLower = patente.Trim.ToLower And p.Ejercicio.Trim = ejercicio And p.Aduana.Trim.ToLower = aduana.Trim.ToLower)
+                p.Patente.ToLower = patente.Trim.ToLower And p.Ejercicio.Trim = ejercicio And p.c_Aduana.Trim.ToLower = aduana.Trim.ToLower)
 
         Return objeto
     End Function
@@ -456,7 +456,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_OrigenRecurso = lista.Find( _
             Function(p As c_OrigenRecurso) _
-                p.OrigenRecurso.ToLower = c_OrigenRecurso.Trim.ToLower)
+                p.c_OrigenRecurso.ToLower = c_OrigenRecurso.Trim.ToLower)
 
         Return objeto
     End Function
@@ -466,7 +466,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_Pais = lista.Find( _
             Function(p As c_Pais) _
-                p.Pais.ToLower = c_Pais.Trim.ToLower)
+                p.c_Pais.ToLower = c_Pais.Trim.ToLower)
 
         Return objeto
     End Function
@@ -478,7 +478,7 @@ Partial Public Class DBCatalogos
         ' a whole string.
         Dim objeto As c_Pais = lista.Find( _
             Function(p As c_Pais) _
-                p.Pais.ToLower = c_Pais.Trim.ToLower And p.Agrupaciones.ToLower = agrupaciones.Trim.ToLower)
+                p.c_Pais.ToLower = c_Pais.Trim.ToLower And p.Agrupaciones.ToLower = agrupaciones.Trim.ToLower)
 
         Return objeto
     End Function
@@ -488,7 +488,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_PatenteAduanal = lista.Find( _
             Function(p As c_PatenteAduanal) _
-                p.PatenteAduanal.ToLower = patente.Trim.ToLower)
+                p.c_PatenteAduanal.ToLower = patente.Trim.ToLower)
 
         Return objeto
     End Function
@@ -498,7 +498,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_PeriodicidadPago = lista.Find( _
             Function(p As c_PeriodicidadPago) _
-                p.PeriodicidadPago = c_PeriodicidadPago.Trim.ToLower)
+                p.c_PeriodicidadPago = c_PeriodicidadPago.Trim.ToLower)
 
         Return objeto
     End Function
@@ -508,7 +508,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_RegimenFiscal = lista.Find( _
             Function(p As c_RegimenFiscal) _
-                p.RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
+                p.c_RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
 
         Return objeto
     End Function
@@ -522,7 +522,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_RegimenFiscal = lista.Find( _
             Function(p As c_RegimenFiscal) _
-                p.RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
+                p.c_RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
 
         Return objeto
     End Function
@@ -536,7 +536,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_RegimenFiscal = lista.Find( _
             Function(p As c_RegimenFiscal) _
-                p.RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
+                p.c_RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
 
         Return objeto
     End Function
@@ -546,7 +546,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_RegimenFiscal = lista.Find( _
             Function(p As c_RegimenFiscal) _
-                p.RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
+                p.c_RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
 
         Return objeto
     End Function
@@ -567,7 +567,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_RegimenFiscal = lista.Find( _
             Function(p As c_RegimenFiscal) _
-                p.RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
+                p.c_RegimenFiscal = c_RegimenFiscal.Trim.ToLower)
 
         Return objeto
     End Function
@@ -586,7 +586,7 @@ Partial Public Class DBCatalogos
         Dim lista As List(Of c_Retenciones) = GetAllRetenciones()
         Dim objeto As c_Retenciones = lista.Find( _
             Function(p As c_Retenciones) _
-                p.Retencion.ToLower = c_Retenciones.Trim.ToLower)
+                p.c_Retenciones.ToLower = c_Retenciones.Trim.ToLower)
 
         Return objeto
     End Function
@@ -596,7 +596,7 @@ Partial Public Class DBCatalogos
 
         Dim objeto As c_TasaOCuota = lista.Find( _
             Function(p As c_TasaOCuota) _
-                p.TasaOCuota.ToLower = c_TasaOCuota.Trim.ToLower)
+                p.c_TasaOCuota.ToLower = c_TasaOCuota.Trim.ToLower)
 
         Return objeto
     End Function
@@ -624,31 +624,26 @@ Partial Public Class DBCatalogos
         ' tipoImpuesto must be exactly "Traslado" or "Retencion" (case-sensitive, no accent). Any
         ' other value returns Nothing without searching.
         If tipoImpuesto = "Traslado" Then
-            ' A row qualifies if any of the three Traslado flags equals "Sí" exactly, accented and
-            ' case-sensitive; the flag for the chosen impuesto is not singled out. Impuesto and
-            ' factor are compared case-insensitively but are not trimmed.
+            ' A row qualifies if its Traslado flag equals "Sí" exactly, accented and
+            ' case-sensitive. Impuesto and factor are compared case-insensitively but are not trimmed.
             Dim objetos As List(Of c_TasaOCuota) =
                 lista.Select(
                     Function(t) t).Where(
-                        Function(x) x.TasaOCuota.ToLower.Trim = c_TasaOCuota.Trim.ToLower And
+                        Function(x) x.c_TasaOCuota.ToLower.Trim = c_TasaOCuota.Trim.ToLower And
                                     x.Impuesto.ToUpper = impuesto.ToUpper And
-                                    x.TipoFactor.ToUpper = factor.ToUpper And
-                                    (x.TrasladoIVA = "Sí" Or
-                                    x.TrasladoIEPS = "Sí" Or
-                                    x.TrasladoISR = "Sí")).ToList()
+                                    x.Factor.ToUpper = factor.ToUpper And
+                                    x.Traslado = "Sí").ToList()
             ' Only the first qualifying row is returned; catalog order decides between duplicates.
             If objetos.Count > 0 Then objeto = objetos(0)
         ElseIf tipoImpuesto = "Retencion" Then
-            ' Same filter as the Traslado branch, but it checks the three Retencion flags instead.
+            ' Same filter as the Traslado branch, but it checks the Retencion flag instead.
             Dim objetos As List(Of c_TasaOCuota) =
                 lista.Select(
                     Function(t) t).Where(
-                        Function(x) x.TasaOCuota.ToLower.Trim = c_TasaOCuota.Trim.ToLower And
+                        Function(x) x.c_TasaOCuota.ToLower.Trim = c_TasaOCuota.Trim.ToLower And
                                     x.Impuesto.ToUpper = impuesto.ToUpper And
-                                    x.TipoFactor.ToUpper = factor.ToUpper And
-                                    (x.RetencionIVA = "Sí" Or
-                                    x.RetencionIEPS = "Sí" Or
-                                    x.RetencionISR = "Sí")).ToList()
+                                    x.Factor.ToUpper = factor.ToUpper And
+                                    x.Retencion = "Sí").ToList()
             If objetos.Count > 0 Then objeto = objetos(0)
         End If
         Return objeto
@@ -679,23 +674,19 @@ Partial Public Class DBCatalogos
             Dim objetos As List(Of c_TasaOCuota) =
                 lista.Select(
                     Function(t) t).Where(
-                        Function(x) CDec(x.TasaOCuota) = c_TasaOCuota And
+                        Function(x) CDec(x.c_TasaOCuota) = c_TasaOCuota And
                                     x.Impuesto.ToUpper = impuesto.ToUpper And
-                                    x.TipoFactor.ToUpper = factor.ToUpper And
-                                    (x.TrasladoIVA = "Sí" Or
-                                    x.TrasladoIEPS = "Sí" Or
-                                    x.TrasladoISR = "Sí")).ToList()
+                                    x.Factor.ToUpper = factor.ToUpper And
+                                    x.Traslado = "Sí").ToList()
             If objetos.Count > 0 Then objeto = objetos(0)
         ElseIf tipoImpuesto = "Retencion" Then
             Dim objetos As List(Of c_TasaOCuota) =
                 lista.Select(
                     Function(t) t).Where(
-                        Function(x) CDec(x.TasaOCuota) = c_TasaOCuota And
+                        Function(x) CDec(x.c_TasaOCuota) = c_TasaOCuota And
                                     x.Impuesto.ToUpper = impuesto.ToUpper And
-                                    x.TipoFactor.ToUpper = factor.ToUpper And
-                                    (x.RetencionIVA = "Sí" Or
-                                    x.RetencionIEPS = "Sí" Or
-                                    x.RetencionISR = "Sí")).ToList()
+                                    x.Factor.ToUpper = factor.ToUpper And
+                                    x.Retencion = "Sí").ToList()
             If objetos.Count > 0 Then objeto = objetos(0)
         End If
         Return objeto

@@ -119,7 +119,7 @@ Partial Public Class DBCatalogos
 
         If Utilities.CStr2(c_ClaveUnidad, "") = "" Then Return Nothing
         c_ClaveUnidad = c_ClaveUnidad.ToLower
-        Return GetClavesUnidad.Where(Function(c As c_ClaveUnidad) (c.ClaveUnidad & " " & c.Nombre & " " & c.Descripcion).ToLower.Contains(c_ClaveUnidad)).Take(15).ToList
+        Return GetClavesUnidad.Where(Function(c As c_ClaveUnidad) (c.c_ClaveUnidad & " " & c.Nombre & " " & c.Descripcion).ToLower.Contains(c_ClaveUnidad)).Take(15).ToList
 
 
     End Function
