@@ -328,7 +328,7 @@ Public Class frmMain
                         End Select
                         With oRespuestaOperacion
                             If .OperacionExitosa Then
-                                If Guardar(oRegistro.UUID, .XML, TipoArchivo.PDF, If(oRegistro.Estatus, 0, 1), .Addenda, VersionSel) Then
+                                If Guardar(oRegistro.UUID, .XML, TipoArchivo.PDF, If(oRegistro.Estatus, 0, 1), If(.Addenda, String.Empty), VersionSel) Then
                                     bgwDescarga.ReportProgress(1)
                                     lblStatus.Text = oRegistro.UUID & " - PDF guardado correctamente."
                                 End If
