@@ -20,7 +20,7 @@ Public Class TimbreFiscalDigital
     Private _noCertificadoSAT As String
     Private _selloSAT As String
 
-    <XmlAttribute> Public Property version() As String
+    <XmlAttribute("Version")> Public Property version() As String
         Get
             Return _version
         End Get
@@ -36,6 +36,8 @@ Public Class TimbreFiscalDigital
             _UUID = value
         End Set
     End Property
+    <XmlAttribute> Public Property RfcProvCertif As String
+    <XmlAttribute> Public Property Leyenda As String
     ''' <summary>
     ''' The "{0:s}" format gives yyyy-MM-ddTHH:mm:ss with no fractions or offset. A value never set
     ''' is written as DateTime.MinValue in that format. DateTime.Parse uses the current culture and
@@ -49,7 +51,7 @@ Public Class TimbreFiscalDigital
             _Fechatimbrado = DateTime.Parse(value)
         End Set
     End Property
-    <XmlAttribute> Public Property selloCFD() As String
+    <XmlAttribute("SelloCFD")> Public Property selloCFD() As String
         Get
             Return _selloCFD
         End Get
@@ -57,7 +59,7 @@ Public Class TimbreFiscalDigital
             _selloCFD = value
         End Set
     End Property
-    <XmlAttribute> Public Property noCertificadoSAT() As String
+    <XmlAttribute("NoCertificadoSAT")> Public Property noCertificadoSAT() As String
         Get
             Return _noCertificadoSAT
         End Get
@@ -65,7 +67,7 @@ Public Class TimbreFiscalDigital
             _noCertificadoSAT = value
         End Set
     End Property
-    <XmlAttribute> Public Property selloSAT() As String
+    <XmlAttribute("SelloSAT")> Public Property selloSAT() As String
         Get
             Return _selloSAT
         End Get
