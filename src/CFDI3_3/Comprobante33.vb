@@ -13,6 +13,7 @@ Namespace CFDI3_3
         <XmlAttribute> Public Property Serie As String
         <XmlAttribute> Public Property Folio As String
         <XmlAttribute> Public Property Fecha As String
+        <XmlAttribute> Public Property Sello As String
         <XmlAttribute> Public Property FormaPago As String
         <XmlAttribute> Public Property NoCertificado As String
         <XmlAttribute> Public Property CondicionesDePago As String
