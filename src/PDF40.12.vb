@@ -15,7 +15,7 @@ Partial Public Class PDF40
     ''' taxes. The totals block comes after all payments. When Complemento.Pagos is Nothing the
     ''' returned table has no rows.
     ''' </summary>
-    Private Function GetPdfPagos(ByVal c As Comprobante40) As PdfPTable
+    Private Function GetPdfPagos(ByVal c As CFDI4_0.Comprobante40) As PdfPTable
         ' The currency fields are shared state that this method rewrites for every payment and
         ' related document. The caller's values are kept here and put back just before the return,
         ' so later sections of the same document format amounts as before.

@@ -39,6 +39,7 @@ Partial Public Class PDF40
         t2.AddCell(DatosTabla(PDFLayout.Cabecera, 286, IIf(Lang = LangSel.SPA, "EMISOR", "ISSUER"), c.Emisor.Nombre, "RFC: " & c.Emisor.Rfc,
                               IIf(Lang = LangSel.SPA, "Régimen Fiscal: ", "Tax Regime: ") & c.Emisor.RegimenFiscal & If(rf Is Nothing, "", " - " & rf.Descripcion)))
         t2.AddCell(ReceptorTabla(c, 286))
+        tbl.DefaultCell.Border = 0
         tbl.AddCell(t2)
         TblHeaderHeight = tbl.TotalHeight
         Return tbl

@@ -1435,5 +1435,11 @@ Public Class Utilities
         End Try
     End Sub
 
+    ''' <summary>
+    ''' PDF de un CFDI 4.0 con el formato por omisión, la plantilla (fondo) y el logo de la sucursal.
+    ''' </summary>
+    Public Shared Function GenerarPDF40(c40 As CFDI4_0.Comprobante40, esCancelado As Boolean, plantilla As Byte(), logo As Byte()) As Byte()
+        Return New PDF40(New PDF40.InfoFormatoPDF, plantilla, logo, esCancelado, False).GetPdfFromComprobante(c40)
+    End Function
 
 End Class
