@@ -34,10 +34,9 @@ Partial Public Class PDF40
     ''' </summary>
     Private Function GetPdfHeader(ByVal c As CFDI4_0.Comprobante40) As PdfPTable
         Dim tbl As PdfPTable = GetPdfHeaderDIF(c)
-        Dim rf = CFDI4_0.Catalogos40.GetV4_c_RegimenFiscal(c.Emisor.RegimenFiscal)
         Dim t2 As PdfPTable = NewPdfTable(572, {286, 286})
         t2.AddCell(DatosTabla(PDFLayout.Cabecera, 286, IIf(Lang = LangSel.SPA, "EMISOR", "ISSUER"), c.Emisor.Nombre, "RFC: " & c.Emisor.Rfc,
-                              IIf(Lang = LangSel.SPA, "Régimen Fiscal: ", "Tax Regime: ") & c.Emisor.RegimenFiscal & If(rf Is Nothing, "", " - " & rf.Descripcion)))
+                              IIf(Lang = LangSel.SPA, "Régimen Fiscal: ", "Tax Regime: ") & c.Emisor.RegimenFiscal))
         t2.AddCell(ReceptorTabla(c, 286))
         tbl.DefaultCell.Border = 0
         tbl.AddCell(t2)
@@ -54,13 +53,11 @@ Partial Public Class PDF40
 
     Private Function ReceptorTabla(ByVal c As CFDI4_0.Comprobante40, ByVal ancho As Single) As PdfPTable
         Dim r = c.Receptor
-        Dim rf = CFDI4_0.Catalogos40.GetV4_c_RegimenFiscal(r.RegimenFiscalReceptor)
-        Dim uso = CFDI4_0.Catalogos40.GetV4_c_UsoCFDI(r.UsoCFDI)
         Dim spa As Boolean = (Lang = LangSel.SPA)
         Return DatosTabla(PDFLayout.ClienteDetalles, ancho, IIf(spa, "RECEPTOR", "RECEIVER"), r.Nombre, "RFC: " & r.Rfc,
                           IIf(spa, "Domicilio Fiscal: ", "Tax Address: ") & r.DomicilioFiscalReceptor,
-                          IIf(spa, "Régimen Fiscal: ", "Tax Regime: ") & r.RegimenFiscalReceptor & If(rf Is Nothing, "", " - " & rf.Descripcion),
-                          IIf(spa, "Uso CFDI: ", "CFDI Use: ") & r.UsoCFDI & If(uso Is Nothing, "", " - " & uso.Descripcion),
+                          IIf(spa, "Régimen Fiscal: ", "Tax Regime: ") & r.RegimenFiscalReceptor,
+                          IIf(spa, "Uso CFDI: ", "CFDI Use: ") & r.UsoCFDI,
                           If(CStr2(r.ResidenciaFiscal, "") = "", "", IIf(spa, "Residencia Fiscal: ", "Tax Residence: ") & r.ResidenciaFiscal & " " & CStr2(r.NumRegIdTrib, "")))
     End Function
 
