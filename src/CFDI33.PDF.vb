@@ -172,7 +172,7 @@ Partial Public Class PDF33
                          ByVal pais As String,
                          ByVal telefono As String
                      ) As String
-        Dim sbDomicilio As New Text.StringBuilder()
+        Dim sbDomicilio As New System.Text.StringBuilder()
         With sbDomicilio
             If CStr2(calle, "") <> "" Then .Append(calle.Trim())
             ' VB treats Nothing as equal to "", so a missing exterior number is skipped like
@@ -275,7 +275,7 @@ Partial Public Class PDF33
     ''' Accepts "#RRGGBB" or bare "RRGGBB". "4682B4" becomes "#4682B4". Shorter strings, other
     ''' lengths, and non-hex digits throw.
     ''' </summary>
-    Private Function GetColor(htmlColor As String) As iTextSharp.text.Color
+    Private Function GetColor(htmlColor As String) As iTextSharp.text.BaseColor
         If htmlColor.Length < 6 Then
             Throw New Exception("HTML Color inválido.")
         End If
@@ -288,7 +288,7 @@ Partial Public Class PDF33
         If Not Regex.IsMatch(Right2(htmlColor, 6), "^[a-fA-F0-9]+$") Then
             Throw New Exception("HTML Color inválido.")
         End If
-        Return New iTextSharp.text.Color(ColorTranslator.FromHtml(htmlColor))
+        Return New iTextSharp.text.BaseColor(ColorTranslator.FromHtml(htmlColor))
     End Function
 
     Public Function NewPdfTable(ByVal totalWidth As Single,
@@ -416,7 +416,7 @@ Partial Public Class PDF33
             ' A WHITE background leaves the cell without any fill, so nothing is painted
             ' behind the text. Any other colour is painted.
             If backgroundColor = WHITE Then
-                Dim no_color As iTextSharp.text.Color = Nothing
+                Dim no_color As iTextSharp.text.BaseColor = Nothing
                 .BackgroundColor = no_color
             Else
                 .BackgroundColor = GetColor(backgroundColor)

@@ -18,7 +18,7 @@ Partial Public Class PDF33
     ''' issue date and withholding key comes first, then an optional grid of withheld taxes with
     ''' base, tax, payment type and amount.
     ''' </summary>
-    Private Function GetPdfRetencionData(c As CFDI3_3.Retenciones1) As PdfPTable
+    Private Function GetPdfRetencionData(c As Retenciones1) As PdfPTable
 
         ' The layout setting switches the borders of every cell in this section between all
         ' four sides and none.

@@ -4,12 +4,6 @@ Imports CALNOFEN.DescargaDesk.Utilities
 Partial Public Class PDF33
 
     ''' <summary>
-    ''' Sum of iTextSharp's border flags top 1, bottom 2, left 4 and right 8, so 15 draws all four
-    ''' sides of a cell.
-    ''' </summary>
-    Private Const ALLBORDERS As Integer = 7 + 8
-
-    ''' <summary>
     ''' Builds the destruction certificate section as one outer table holding nested tables.
     ''' Requires c.Complemento.CertificadoDestruccion to be set, since it is read here without a
     ''' check.

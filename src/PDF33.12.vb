@@ -4,8 +4,6 @@ Imports System.Text
 Imports iTextSharp.text.pdf
 Partial Public Class PDF33
 
-    Private Const VERTICAL_NON_PRINTABLE_ZONE = 90.0!
-
 
 #Region "PDF COMPLEMENTOS"
     ''' <summary>

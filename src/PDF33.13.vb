@@ -2,11 +2,6 @@ Imports CALNOFEN.DescargaDesk.Utilities
 Imports System.Text
 
 Partial Public Class PDF33
-    ''' <summary>
-    ''' Bit mask of the four iTextSharp border sides (top 1, bottom 2, left 4, right 8), so 15 draws
-    ''' the full box and 0 draws none.
-    ''' </summary>
-    Private Const ALLBORDERS As Integer = &HF
     Private Const VERTICAL_NON_PRINTABLE_ZONE As Single = 90.0F
 
 #Region "Campos privados"
@@ -88,6 +83,7 @@ Partial Public Class PDF33
                             ' Quantity is shown with three decimals and no currency symbol. The
                             ' money columns use DecimalDigits and CurrencySymbol instead.
                             .AddCell(TextCell(Dec2Str(oCon.cantidad, 3, "", False), 1, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
+                            .AddCell(TextCell(DBCatalogos.GetClaveTipoCombustible(oCon.tipoCombustible).Descripcion, 1, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                             .AddCell(TextCell(oCon.nombreCombustible, 1, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                             .AddCell(TextCell(oCon.folioOperacion, 1, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                             .AddCell(TextCell(Dec2Str(oCon.valorUnitario, DecimalDigits, CurrencySymbol, False), 1, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))

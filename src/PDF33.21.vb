@@ -4,20 +4,6 @@ Imports iTextSharp.text.html
 
 Partial Public Class PDF33
 
-    ''' <summary>
-    ''' Passed to every Dec2Str call in this class, so all amounts in these sections share one
-    ''' currency symbol.
-    ''' </summary>
-    Private Property CurrencySymbol As String
-    Public Property PDFLayout As InfoFormatoPDF
-    Public Property Lang As LangSel
-    ''' <summary>
-    ''' Used for every amount formatted through Dec2Str here, in both the trust and the interest
-    ''' sections.
-    ''' </summary>
-    Public Property DecimalDigits As Integer
-
-
     ' ----------------------------------------------------------------------------
     ' -- GENERACION DE CADENA PDF, COMPLEMENTO FIDEICOMISO NO EMPRESARIAL
     ' --   PARAMETROS: 

@@ -3,6 +3,7 @@ Imports System.Drawing.Printing
 Imports iTextSharp.text
 Imports iTextSharp.text.html
 Imports iTextSharp.text.pdf
+Imports CFDRetenciones10 = CALNOFEN.DescargaDesk
 
 
 Partial Public Class PDF33
@@ -96,6 +97,8 @@ Partial Public Class PDF33
             .AddCell(TextCell(If(Lang = LangSel.SPA, "PREMIOS", "AWARDS"), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
 
             .AddCell(TextCell(If(Lang = LangSel.SPA, "Entidad Federativa", "Federal Entity"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+            Dim dbcatent As DBCatalogos.c_EntidadFederativa = DBCatalogos.GetEntidadFederativa(c.Complemento.Premios.EntidadFederativa)
+            .AddCell(TextCell(CStr2(c.Complemento.Premios.EntidadFederativa, "") + " - " + If(dbcatent IsNot Nothing, dbcatent.Descripcion, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
             .AddCell(TextCell(If(Lang = LangSel.SPA, "Monto Total Pago", "Total Amount Paid"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
             .AddCell(TextCell(Dec2Str(c.Complemento.Premios.MontTotPago, DecimalDigits, CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 

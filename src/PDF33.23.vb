@@ -3,12 +3,6 @@ Imports iTextSharp.text.pdf
 Imports CALNOFEN.DescargaDesk.DB
 
 Partial Public Class PDF33
-    ''' <summary>
-    ''' Border mask for iTextSharp cells: TOP 1 + BOTTOM 2 + LEFT 4 + RIGHT 8 = 15, so every side of
-    ''' a cell is drawn.
-    ''' </summary>
-    Const ALLBORDERS = &HF
-
 #Region "Partial de plantilla"
 
 #Region "plantilla de retenciones"

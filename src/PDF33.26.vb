@@ -130,13 +130,13 @@ Partial Public Class PDF33
                         Dim g As New PdfGState()
                         g.FillOpacity = 0.7F
                         .SetGState(g)
-                        .SetColorFill(Color.RED)
+                        .SetColorFill(BaseColor.Red)
                         .SetFontAndSize(_FontB, 100)
                     Else
                         Dim g As New PdfGState()
                         g.FillOpacity = 0.4F
                         .SetGState(g)
-                        .SetColorFill(Color.DARK_GRAY)
+                        .SetColorFill(BaseColor.DarkGray)
                         .SetFontAndSize(_FontB, 100)
 
                     End If
