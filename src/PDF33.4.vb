@@ -396,7 +396,7 @@ Partial Public Class PDF33
         Dim tr As DBCatalogos.c_TipoRelacion = DBCatalogos.GetTipoRelacion(c.CfdiRelacionados.TipoRelacion)
         ' tr.Descripcion is trimmed before being placed between the key and the closing
         ' parenthesis.
-        Dim str As String = IIf(Lang = LangSel.SPA, "CFDI'S RELACIONADOS (RELACIÓN: ", "RELATED CFDI'S (RELATION: ") & tr.Clave & " - " & tr.Descripcion.Trim() & ")"
+        Dim str As String = IIf(Lang = LangSel.SPA, "CFDI'S RELACIONADOS (RELACIÓN: ", "RELATED CFDI'S (RELATION: ") & tr.c_TipoRelacion & " - " & tr.Descripcion.Trim() & ")"
         With t
             .AddCell(TextCell(str, 1, 7.0F, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, BorderValue, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
         End With
