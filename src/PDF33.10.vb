@@ -74,7 +74,7 @@ Partial Public Class PDF33
                         .AddCell(TextCell(IIf(Lang = LangSel.SPA, "Tipo Pago Retención", "Retention Payment Type"), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, B, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                         .AddCell(TextCell(IIf(Lang = LangSel.SPA, "Monto Retención", "Retention Amount"), 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, B, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
-                        For Each imp As CFDI3_3.ImpRetenidos In c.Totales.ImpRetenidos
+                        For Each imp As ImpRetenidos In c.Totales.ImpRetenidos
 
 
                             ' A base of zero or less shows a blank cell, so the amount still

@@ -1435,5 +1435,13 @@ Public Class Utilities
         End Try
     End Sub
 
+    ''' <summary>
+    ''' PDF de un CFDI 3.3 con la plantilla (PDF de fondo) y el logo de la sucursal, el formato por
+    ''' omisión y la marca CANCELADO cuando esCancelado.
+    ''' </summary>
+    Public Shared Function GenerarPDF(c As CFDI3_3.Comprobante33, esCancelado As Boolean, plantilla As Byte(), logo As Byte()) As Byte()
+        Return New PDF33(New PDF33.InfoFormatoPDF, plantilla, logo, esCancelado, False).GetPdfFromComprobante(c)
+    End Function
+
 
 End Class
