@@ -44,9 +44,8 @@ Partial Public Class PDF33
         Dim spa As Boolean = (Lang = LangSel.SPA)
         Dim t2 As PdfPTable = NewPdfTable(572, {286, 286})
         If TypeOf c Is CFDI3_3.Comprobante33 Then
-            Dim rf = DBCatalogos.GetRegimenFiscal(c.Emisor.RegimenFiscal)
             t2.AddCell(DatosTabla(PDFLayout.Cabecera, 286, IIf(spa, "EMISOR", "ISSUER"), c.Emisor.Nombre, "RFC: " & c.Emisor.Rfc,
-                                  IIf(spa, "Régimen Fiscal: ", "Tax Regime: ") & c.Emisor.RegimenFiscal & If(rf Is Nothing, "", " - " & rf.Descripcion)))
+                                  IIf(spa, "Régimen Fiscal: ", "Tax Regime: ") & c.Emisor.RegimenFiscal))
             t2.AddCell(ReceptorTabla(c, 286))
         Else
             Dim n = c.Receptor.Nacional, e = c.Receptor.Extranjero
@@ -69,10 +68,9 @@ Partial Public Class PDF33
 
     Private Function ReceptorTabla(ByVal c As CFDI3_3.Comprobante33, ByVal ancho As Single) As PdfPTable
         Dim r = c.Receptor
-        Dim uso = DBCatalogos.GetUsoCFDI(r.UsoCFDI)
         Dim spa As Boolean = (Lang = LangSel.SPA)
         Return DatosTabla(PDFLayout.ClienteDetalles, ancho, IIf(spa, "RECEPTOR", "RECEIVER"), r.Nombre, "RFC: " & r.Rfc,
-                          IIf(spa, "Uso CFDI: ", "CFDI Use: ") & r.UsoCFDI & If(uso Is Nothing, "", " - " & uso.Descripcion),
+                          IIf(spa, "Uso CFDI: ", "CFDI Use: ") & r.UsoCFDI,
                           If(CStr2(r.ResidenciaFiscal, "") = "", "", IIf(spa, "Residencia Fiscal: ", "Tax Residence: ") & r.ResidenciaFiscal & " " & CStr2(r.NumRegIdTrib, "")))
     End Function
 
