@@ -1,12 +1,15 @@
 ''' <summary>
 ''' Ayuda de las pruebas: responde los cuadros de mensaje que el programa abre (en el hilo de la
-''' interfaz, dentro de su ciclo modal) y guarda sus textos.
+''' interfaz, dentro de su ciclo modal), guarda sus textos y atiende las demás ventanas visibles.
 ''' </summary>
 Public Class Dialogos
     Implements IDisposable
 
     Public ReadOnly Property Mensajes As New List(Of String)
     Public Property Respuesta As DialogResult = DialogResult.Yes
+    ''' <summary>Se llama en cada vuelta con cada ventana visible que no es un mensaje.</summary>
+    Public Property AlAbrir As Action(Of Form)
+    Private ocupado As Boolean
     Private WithEvents tmr As New Timer With {.Interval = 100}
 
     Public Sub New()
@@ -14,14 +17,30 @@ Public Class Dialogos
     End Sub
 
     Private Sub tmr_Tick(sender As Object, e As EventArgs) Handles tmr.Tick
-        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If frm.GetType().Name.Contains("MessageBox") Then
-                Dim campo = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                Mensajes.Add(If(campo IsNot Nothing, CStr(campo.GetValue(frm)), frm.Text))
-                frm.DialogResult = Respuesta
-            End If
-        Next
+        If ocupado Then Return
+        ocupado = True
+        Try
+            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If frm.GetType().Name.Contains("MessageBox") Then
+                    Dim campo = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    SyncLock Mensajes
+                        Mensajes.Add(If(campo IsNot Nothing, CStr(campo.GetValue(frm)), frm.Text))
+                    End SyncLock
+                    frm.DialogResult = Respuesta
+                ElseIf AlAbrir IsNot Nothing AndAlso frm.Visible Then
+                    AlAbrir.Invoke(frm)
+                End If
+            Next
+        Finally
+            ocupado = False
+        End Try
     End Sub
+
+    Public Function Recibido(texto As String) As Boolean
+        SyncLock Mensajes
+            Return Mensajes.Any(Function(m) m.Contains(texto))
+        End SyncLock
+    End Function
 
     ''' <summary>Procesa mensajes hasta que se cumpla la condición o pase el tiempo.</summary>
     Public Shared Function Esperar(condicion As Func(Of Boolean), Optional segundos As Integer = 20) As Boolean
