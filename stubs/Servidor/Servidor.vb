@@ -3,7 +3,7 @@
 ' operations the program calls, and its update site (an HttpListener reached through http_proxy),
 ' serving the data of its folder datos/: cuentas.xml (accounts, branches, CFDI index), cfdi/,
 ' sucursales/ (PDF backgrounds, logos) and update/ (files of the update URLs).
-' Start: mono Servidor.exe [datos folder] [WCF port, 8733] [update HTTP port, 8734]
+' Start: mono Servidor.exe [datos folder] [WCF port, 8733 (and +2 for srvDesk)] [update HTTP port, 8734]
 
 Imports System.Globalization
 Imports System.Net
@@ -247,10 +247,11 @@ Namespace Servidor
                 .MaxReceivedMessageSize = Integer.MaxValue, .MaxBufferSize = Integer.MaxValue, .MaxBufferPoolSize = Integer.MaxValue,
                 .SendTimeout = TimeSpan.FromMinutes(5), .ReceiveTimeout = TimeSpan.FromMinutes(5),
                 .ReaderQuotas = Xml.XmlDictionaryReaderQuotas.Max}
-            ' One host per service: under Mono a second endpoint path on one host is never dispatched.
-            For Each servicio In {New With {.Contrato = GetType(IConexionRemota), .Ruta = "ConexionRemota.svc"},
-                                  New With {.Contrato = GetType(IServicioEscritorio), .Ruta = "ServicioEscritorio.svc"}}
-                Dim host As New ServiceHost(New Servicios(datos), New Uri(String.Format("http://localhost:{0}/{1}", puerto, servicio.Ruta)))
+            ' One host and one port per service (as in App.config): under Mono two hosts on one port
+            ' can take each other's requests on a kept-alive connection, which then never get an answer.
+            For Each servicio In {New With {.Contrato = GetType(IConexionRemota), .Ruta = "ConexionRemota.svc", .Puerto = puerto},
+                                  New With {.Contrato = GetType(IServicioEscritorio), .Ruta = "ServicioEscritorio.svc", .Puerto = puerto + 2}}
+                Dim host As New ServiceHost(New Servicios(datos), New Uri(String.Format("http://localhost:{0}/{1}", servicio.Puerto, servicio.Ruta)))
                 host.AddServiceEndpoint(servicio.Contrato, binding, "")
                 host.Open()
             Next
@@ -262,7 +263,7 @@ Namespace Servidor
             hilo.Start()
 
             Console.WriteLine("Datos: {0}", datos)
-            Console.WriteLine("Servicios: http://localhost:{0}/ConexionRemota.svc, http://localhost:{0}/ServicioEscritorio.svc", puerto)
+            Console.WriteLine("Servicios: http://localhost:{0}/ConexionRemota.svc, http://localhost:{1}/ServicioEscritorio.svc", puerto, puerto + 2)
             Console.WriteLine("Actualizaciones: puerto {0} (use http_proxy=http://127.0.0.1:{0})", puertoHttp)
             Thread.Sleep(Timeout.Infinite)
         End Sub

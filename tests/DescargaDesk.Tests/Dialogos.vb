@@ -7,6 +7,7 @@ Public Class Dialogos
 
     Public ReadOnly Property Mensajes As New List(Of String)
     Public Property Respuesta As DialogResult = DialogResult.Yes
+    Public Property Responder As Func(Of String, DialogResult)
     ''' <summary>Se llama en cada vuelta con cada ventana visible que no es un mensaje.</summary>
     Public Property AlAbrir As Action(Of Form)
     Private ocupado As Boolean
@@ -23,10 +24,11 @@ Public Class Dialogos
             For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If frm.GetType().Name.Contains("MessageBox") Then
                     Dim campo = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    Dim texto = If(campo IsNot Nothing, CStr(campo.GetValue(frm)), frm.Text)
                     SyncLock Mensajes
-                        Mensajes.Add(If(campo IsNot Nothing, CStr(campo.GetValue(frm)), frm.Text))
+                        Mensajes.Add(texto)
                     End SyncLock
-                    frm.DialogResult = Respuesta
+                    frm.DialogResult = If(Responder IsNot Nothing, Responder(texto), Respuesta)
                 ElseIf AlAbrir IsNot Nothing AndAlso frm.Visible Then
                     AlAbrir.Invoke(frm)
                 End If

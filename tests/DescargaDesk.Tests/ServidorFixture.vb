@@ -17,7 +17,7 @@ Public Class ServidorFixture
         Environment.SetEnvironmentVariable("no_proxy", "localhost,127.0.0.1")
         proceso = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}""", Path.Combine(raiz, "stubs", "Servidor", "bin", "Debug", "net48", "Servidor.exe"), Datos)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         proceso.BeginOutputReadLine()
-        Dialogos.Esperar(Function() Escucha(8733) AndAlso Escucha(8734), 60)
+        Dialogos.Esperar(Function() Escucha(8733) AndAlso Escucha(8734) AndAlso Escucha(8735), 60)
     End Sub
 
     Private Shared Function Escucha(puerto As Integer) As Boolean

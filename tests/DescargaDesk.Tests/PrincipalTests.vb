@@ -1,0 +1,189 @@
+Imports CALNOFEN.DescargaDesk.srvCR
+
+''' <summary>
+''' Los trabajos de la ventana principal, desde su arranque, contra el sustituto de los servicios.
+''' </summary>
+<Collection("Servidor")>
+Public Class PrincipalTests
+    Private ReadOnly servidor As ServidorFixture
+
+    Public Sub New(servidor As ServidorFixture)
+        Me.servidor = servidor
+        File.SetLastWriteTime(Path.Combine(servidor.Datos, "update", "descargadeskFL.exe"), Date.Now.AddYears(-1))
+        If File.Exists(Utilities.ConfigFile) Then File.Delete(Utilities.ConfigFile)
+    End Sub
+
+    ''' <summary>Arranca frmMain como lo hace el programa y entra con esas credenciales.</summary>
+    Friend Shared Function Abrir(dlg As Dialogos, rfc As String, cuenta As String, password As String) As frmMain
+        Dim entro As Boolean
+        dlg.AlAbrir = Sub(f)
+                          Dim login = TryCast(f, frmLogin)
+                          If login Is Nothing OrElse entro Then Return
+                          entro = True
+                          login.txtRFC.Text = rfc : login.txtCuenta.Text = cuenta : login.txtPassword.Text = password
+                          login.btnLogin.PerformClick()
+                      End Sub
+        ' Los clientes WCF de una ventana anterior, sin cerrar, retienen su conexión bajo Mono; al
+        ' recogerlos antes, la sesión nueva no espera por ella.
+        GC.Collect() : GC.WaitForPendingFinalizers()
+        Dim frm As New frmMain
+        frm.Show()
+        Assert.True(Dialogos.Esperar(Function() entro AndAlso frm.lblStatus.Text = "Terminado." AndAlso Not frm.bgwRegistros.IsBusy, 60))
+        Return frm
+    End Function
+
+    ''' <summary>Cambia el periodo (y la versión) y espera a que la lista se recargue.</summary>
+    Friend Shared Sub Filtrar(frm As frmMain, inicio As Date, fin As Date, Optional version As String = Nothing)
+        If version IsNot Nothing Then frm.cmbVersion.SelectedValue = version : Esperar(frm)
+        frm.ccFin.Value = fin : Esperar(frm)
+        frm.ccInicio.Value = inicio : Esperar(frm)
+    End Sub
+
+    Friend Shared Sub Esperar(frm As frmMain)
+        Dialogos.Esperar(Function() False, 1)
+        Assert.True(Dialogos.Esperar(Function() Not frm.bgwRegistros.IsBusy AndAlso Not frm.bgwDescarga.IsBusy AndAlso Not frm.bgwReporte.IsBusy, 120))
+        Dialogos.Esperar(Function() False, 1)
+    End Sub
+
+    Friend Shared Function Filas(frm As frmMain) As List(Of Janus.Windows.GridEX.GridEXRow)
+        Return frm.gridRegistros.GetRows().ToList()
+    End Function
+
+    ''' <summary>Marca las filas de esos UUID en la columna de selección, como un clic del usuario.</summary>
+    Friend Shared Sub Marcar(frm As frmMain, ParamArray uuids As String())
+        Dim dgv = frm.gridRegistros.Controls.OfType(Of DataGridView)().First()
+        For Each fila As DataGridViewRow In dgv.Rows
+            fila.Cells("CheckBox").Value = uuids.Contains(CStr(fila.Cells("UUID").Value))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LoginPideCadaCampoYMuestraElErrorDelServicio()
+        Using dlg As New Dialogos, login As New frmLogin
+            login.Show()
+            login.btnLogin.PerformClick()
+            login.txtRFC.Text = "DEM010101AB1" : login.btnLogin.PerformClick()
+            login.txtCuenta.Text = "DEMO" : login.btnLogin.PerformClick()
+            login.txtPassword.Text = "mala" : login.btnLogin.PerformClick()
+            Assert.Equal({"RFC es requerido.", "Cuenta es requerido.", "Contraseña es requerido."}, dlg.Mensajes.Take(3))
+            Assert.StartsWith("Credenciales inválidas.", dlg.Mensajes(3))
+            Assert.True(login.Visible)
+            Assert.NotEqual(DialogResult.OK, login.DialogResult)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MatrizCambiaDeSucursalYSucursalNo()
+        Using dlg As New Dialogos
+            Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
+                Assert.Equal({"DEMO", "DEMO-GDL"}, CType(frm.cmbSucursal.DataSource, srvDesk.SucursalDesk()).Select(Function(s) s.Cuenta))
+                Assert.True(frm.cmbSucursal.Enabled)
+                Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
+                frm.cmbSucursal.SelectedValue = "DEMO-GDL" : Esperar(frm)
+                Assert.Equal(2, Filas(frm).Count)
+                frm.Close()
+            End Using
+        End Using
+        Using dlg As New Dialogos
+            Using frm = Abrir(dlg, "PRU020202CD2", "PRUEBA-SUR", "Prueba2024")
+                Assert.Equal("PRUEBA-SUR", frm.cmbSucursal.SelectedValue)
+                Assert.False(frm.cmbSucursal.Enabled)
+                frm.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ListaPorPaginasYPorVersion()
+        Using dlg As New Dialogos
+            Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
+                Assert.Equal("4.0", frm.cmbVersion.SelectedValue)
+                Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
+                Assert.Equal(23, Filas(frm).Select(Function(f) f.Cells("UUID").Text).Distinct().Count())
+                Assert.Equal(23, Filas(frm).Count)
+                Assert.Equal("Registros: 23", frm.lblTotalRegistros.Text)
+                Filtrar(frm, New Date(2022, 6, 1), New Date(2022, 6, 30), "3.3")
+                Assert.Equal(5, Filas(frm).Count)
+                Assert.Equal("Registros: 5", frm.lblTotalRegistros.Text)
+                frm.Close()
+            End Using
+        End Using
+    End Sub
+
+    Friend Const A101 As String = "886777B6-7819-5D0B-923F-FEEC8CB34066", A106 As String = "2AEEA6F1-6AB4-5C92-A829-ECDEBB24A177"
+    Friend Const A111 As String = "0662D6B3-FBD1-512F-95BA-AB6E48672BB8"
+
+    Friend Shared Function Carpeta(clave As String) As String
+        Dim dir = Path.Combine(Path.GetTempPath(), clave & "_" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(dir)
+        Utilities.AgregarEntradaConfig(clave, dir)
+        Return dir
+    End Function
+
+    <Fact>
+    Public Sub DescargaXMLDeLasFilasMarcadasConSuNombre()
+        Dim dir = Carpeta("RutaXML")
+        Using dlg As New Dialogos With {.Respuesta = DialogResult.No}
+            Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
+                Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
+                Marcar(frm, A101, A111)
+                frm.btnXML.PerformClick() : Esperar(frm)
+                Assert.Equal({"A101_" & A101 & ".xml", "A111_" & A111 & ".xml"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+                frm.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DescargaAcusesDeEnvioYDeCancelacion()
+        Dim envio = Carpeta("RutaAcuseEnvio"), cancelacion = Carpeta("RutaAcuseCancelacion")
+        Using dlg As New Dialogos With {.Respuesta = DialogResult.No}
+            Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
+                Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
+                Marcar(frm, A101, A106)
+                frm.btnAcuseEnvio.PerformClick() : Esperar(frm)
+                frm.btnAcuseCancelacion.PerformClick() : Esperar(frm)
+                Assert.Equal({"ACUSE_ENVIO_" & A106 & ".xml", "ACUSE_ENVIO_" & A101 & ".xml"}, Directory.GetFiles(envio).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+                Assert.Equal({"ACUSE_CAN_" & A106 & ".xml"}, Directory.GetFiles(cancelacion).Select(Function(f) Path.GetFileName(f)))
+                Assert.True(dlg.Recibido("Se descargaron"))
+                frm.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CerrarPreguntaYCancelarDetieneLaDescarga()
+        Dim dir = Carpeta("RutaPDF")
+        Using dlg As New Dialogos
+            Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
+                Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
+                Marcar(frm, Filas(frm).Select(Function(f) f.Cells("UUID").Text).ToArray())
+                dlg.Responder = Function(t) If(t.StartsWith("Se cancelará"), DialogResult.Yes, DialogResult.No)
+                frm.btnPDF.PerformClick()
+                frm.Close()
+                Assert.True(frm.Visible)
+                Assert.True(dlg.Recibido("La aplicación se encuentra trabajando"))
+                frm.btnCancelar.PerformClick() : Esperar(frm)
+                Assert.Equal("Descarga cancelada.", frm.lblStatus.Text)
+                Assert.InRange(Directory.GetFiles(dir).Length, 0, 22)
+                frm.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActualizacionNuevaSeOfreceYSeDescarga()
+        Dim archivo = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "update", "descargadeskFL.exe")
+        If File.Exists(archivo) Then File.Delete(archivo)
+        File.SetLastWriteTime(Path.Combine(servidor.Datos, "update", "descargadeskFL.exe"), Date.Now.AddDays(2))
+        Using dlg As New Dialogos
+            Using frm As New frmMain
+                frm.Show()
+                Assert.True(Dialogos.Esperar(Function() File.Exists(archivo), 60), String.Join("|", dlg.Mensajes))
+                Assert.True(dlg.Recibido("Hay una nueva actualización disponible"))
+                frm.Close()
+            End Using
+        End Using
+    End Sub
+
+End Class
