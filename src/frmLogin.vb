@@ -96,6 +96,7 @@ Public Class frmLogin
                 End With
             End With
             oRespuesta = oProxy.ObtenerNumerosCreditos(oCredenciales)
+            oProxy.Close()
             If Not oRespuesta.OperacionExitosa Then
                 Throw New Exception(oRespuesta.ErrorGeneral & " - " & oRespuesta.ErrorDetallado)
             End If

@@ -58,3 +58,41 @@ Public Class Dialogos
         tmr.Dispose()
     End Sub
 End Class
+
+''' <summary>
+''' Ayuda de las pruebas: un solo hilo para todas las ventanas, como en el programa. xunit corre
+''' cada prueba en el hilo que le toca, y las ventanas de un hilo que ya no procesa mensajes dejan
+''' esperando para siempre a quien les hace Invoke.
+''' </summary>
+Public NotInheritable Class HiloUI
+    Private Shared ReadOnly cola As New Concurrent.BlockingCollection(Of Action)
+    Private Shared hilo As Threading.Thread
+
+    Public Shared Sub Ejecutar(accion As Action)
+        SyncLock cola
+            If hilo Is Nothing Then
+                hilo = New Threading.Thread(Sub()
+                                                For Each a In cola.GetConsumingEnumerable()
+                                                    a()
+                                                Next
+                                            End Sub) With {.IsBackground = True}
+                hilo.SetApartmentState(Threading.ApartmentState.STA)
+                hilo.Start()
+            End If
+        End SyncLock
+        Dim err As Exception = Nothing
+        Using hecho As New Threading.ManualResetEventSlim()
+            cola.Add(Sub()
+                         Try
+                             accion()
+                         Catch ex As Exception
+                             err = ex
+                         Finally
+                             hecho.Set()
+                         End Try
+                     End Sub)
+            hecho.Wait()
+        End Using
+        If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
+    End Sub
+End Class
