@@ -30,57 +30,51 @@ Public Class PDFReporteTests
 
     Private Function PDF(version As String, inicio As Date, fin As Date, ParamArray uuids As String()) As Dictionary(Of String, String)
         Dim dir = P.Carpeta("RutaPDF")
-        Using dlg As New Dialogos With {.Respuesta = DialogResult.No}
-            Using frm = P.Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
-                P.Filtrar(frm, inicio, fin, version)
-                P.Marcar(frm, uuids)
-                frm.btnPDF.PerformClick() : P.Esperar(frm)
-                frm.Close()
-            End Using
-        End Using
+        Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+        P.Filtrar(frm, inicio, fin, version)
+        P.Marcar(frm, uuids)
+        frm.btnPDF.PerformClick() : P.Esperar(frm)
         Return Directory.GetFiles(dir).ToDictionary(Function(f) Path.GetFileName(f), Function(f) TextoPDF(File.ReadAllBytes(f)))
     End Function
 
     <Fact>
     Public Sub PDF40DeLasFilasMarcadasYCanceladoEnElCancelado()
         HiloUI.Ejecutar(Sub()
-                Dim pdfs = PDF("4.0", New Date(2024, 3, 1), New Date(2024, 3, 31), P.A101, P.A106)
-                Assert.Equal({"A101_" & P.A101 & ".pdf", "A106_" & P.A106 & ".pdf"}, pdfs.Keys.OrderBy(Function(k) k))
-                Assert.Contains("DEMOSTRACIONES DEL NORTE", pdfs("A101_" & P.A101 & ".pdf"))
-                Assert.DoesNotContain("CANCELADO", pdfs("A101_" & P.A101 & ".pdf"))
-                Assert.Contains("CANCELADO", pdfs("A106_" & P.A106 & ".pdf"))
+            Dim pdfs = PDF("4.0", New Date(2024, 3, 1), New Date(2024, 3, 31), P.A101, P.A106)
+            Assert.Equal({"A101_" & P.A101 & ".pdf", "A106_" & P.A106 & ".pdf"}, pdfs.Keys.OrderBy(Function(k) k))
+            Assert.Contains("DEMOSTRACIONES DEL NORTE", pdfs("A101_" & P.A101 & ".pdf"))
+            Assert.DoesNotContain("CANCELADO", pdfs("A101_" & P.A101 & ".pdf"))
+            Assert.Contains("CANCELADO", pdfs("A106_" & P.A106 & ".pdf"))
         End Sub)
     End Sub
 
     <Fact>
     Public Sub PDF33DeLasFilasMarcadasYCanceladoEnElCancelado()
         HiloUI.Ejecutar(Sub()
-                Dim pdfs = PDF("3.3", New Date(2022, 6, 1), New Date(2022, 6, 30), B1, B4)
-                Assert.Equal(2, pdfs.Count)
-                Assert.DoesNotContain("CANCELADO", pdfs.Single(Function(p) p.Key.EndsWith(B1 & ".pdf")).Value)
-                Assert.Contains("CANCELADO", pdfs.Single(Function(p) p.Key.EndsWith(B4 & ".pdf")).Value)
+            Dim pdfs = PDF("3.3", New Date(2022, 6, 1), New Date(2022, 6, 30), B1, B4)
+            Assert.Equal(2, pdfs.Count)
+            Assert.DoesNotContain("CANCELADO", pdfs.Single(Function(p) p.Key.EndsWith(B1 & ".pdf")).Value)
+            Assert.Contains("CANCELADO", pdfs.Single(Function(p) p.Key.EndsWith(B4 & ".pdf")).Value)
         End Sub)
     End Sub
 
     <Fact>
     Public Sub Reporte40Y33TienenUnBloquePorComprobanteYPidenSeleccion()
         HiloUI.Ejecutar(Sub()
-            Dim dir = P.Carpeta("RutaReporte"), reporte40 As String, reporte33 As String
-            Using dlg As New Dialogos With {.Respuesta = DialogResult.No}, frm = P.Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
+            Dim dir = P.Carpeta("RutaReporte")
+            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
             P.Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
             P.Marcar(frm)
             frm.tsmiReporteConceptosFacturados.PerformClick() : P.Esperar(frm)
             Assert.True(dlg.Recibido("Seleccione los registros para el reporte."))
             P.Marcar(frm, P.A101, P.A111)
             frm.tsmiReporteConceptosFacturados.PerformClick() : P.Esperar(frm)
-            reporte40 = File.ReadAllText(Directory.GetFiles(dir).Single(), Text.Encoding.GetEncoding(1252))
+            Dim reporte40 = File.ReadAllText(Directory.GetFiles(dir).Single(), Text.Encoding.GetEncoding(1252))
             File.Delete(Directory.GetFiles(dir).Single())
             P.Filtrar(frm, New Date(2022, 6, 1), New Date(2022, 6, 30), "3.3")
             P.Marcar(frm, B1)
             frm.tsmiReporteConceptosFacturados.PerformClick() : P.Esperar(frm)
-            reporte33 = File.ReadAllText(Directory.GetFiles(dir).Single(), Text.Encoding.GetEncoding(1252))
-            frm.Close()
-            End Using
+            Dim reporte33 = File.ReadAllText(Directory.GetFiles(dir).Single(), Text.Encoding.GetEncoding(1252))
             Assert.Matches("Reporte_\d{14}\.csv", Path.GetFileName(Directory.GetFiles(dir).Single()))
             Assert.Equal(2, Text.RegularExpressions.Regex.Matches(reporte40, "^Folio,UUID,Fecha", Text.RegularExpressions.RegexOptions.Multiline).Count)
             Assert.Contains("101," & P.A101 & ",", reporte40)

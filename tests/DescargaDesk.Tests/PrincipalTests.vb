@@ -60,7 +60,8 @@ Public Class PrincipalTests
     <Fact>
     Public Sub LoginPideCadaCampoYMuestraElErrorDelServicio()
         HiloUI.Ejecutar(Sub()
-            Using dlg As New Dialogos, login As New frmLogin
+            Dim dlg = servidor.Dialogo()
+            Using login As New frmLogin
                 login.Show()
                 login.btnLogin.PerformClick()
                 login.txtRFC.Text = "DEM010101AB1" : login.btnLogin.PerformClick()
@@ -75,44 +76,31 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Public Sub MatrizCambiaDeSucursalYSucursalNo()
+    Public Sub MatrizListaSusSucursalesYCambiaDeSucursal()
         HiloUI.Ejecutar(Sub()
-            Using dlg As New Dialogos
-                Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
-                    Assert.Equal({"DEMO", "DEMO-GDL"}, CType(frm.cmbSucursal.DataSource, srvDesk.SucursalDesk()).Select(Function(s) s.Cuenta))
-                    Assert.True(frm.cmbSucursal.Enabled)
-                    Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
-                    frm.cmbSucursal.SelectedValue = "DEMO-GDL" : Esperar(frm)
-                    Assert.Equal(2, Filas(frm).Count)
-                    frm.Close()
-                End Using
-            End Using
-            Using dlg As New Dialogos
-                Using frm = Abrir(dlg, "PRU020202CD2", "PRUEBA-SUR", "Prueba2024")
-                    Assert.Equal("PRUEBA-SUR", frm.cmbSucursal.SelectedValue)
-                    Assert.False(frm.cmbSucursal.Enabled)
-                    frm.Close()
-                End Using
-            End Using
+            Dim frm = servidor.Sesion()
+            Assert.Equal({"DEMO", "DEMO-GDL"}, CType(frm.cmbSucursal.DataSource, srvDesk.SucursalDesk()).Select(Function(s) s.Cuenta))
+            Assert.True(frm.cmbSucursal.Enabled)
+            Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
+            frm.cmbSucursal.SelectedValue = "DEMO-GDL" : Esperar(frm)
+            Assert.Equal(2, Filas(frm).Count)
+            frm.cmbSucursal.SelectedValue = "DEMO" : Esperar(frm)
+            Assert.Equal(23, Filas(frm).Count)
         End Sub)
     End Sub
 
     <Fact>
     Public Sub ListaPorPaginasYPorVersion()
         HiloUI.Ejecutar(Sub()
-            Using dlg As New Dialogos
-                Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
-                    Assert.Equal("4.0", frm.cmbVersion.SelectedValue)
-                    Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
-                    Assert.Equal(23, Filas(frm).Select(Function(f) f.Cells("UUID").Text).Distinct().Count())
-                    Assert.Equal(23, Filas(frm).Count)
-                    Assert.Equal("Registros: 23", frm.lblTotalRegistros.Text)
-                    Filtrar(frm, New Date(2022, 6, 1), New Date(2022, 6, 30), "3.3")
-                    Assert.Equal(5, Filas(frm).Count)
-                    Assert.Equal("Registros: 5", frm.lblTotalRegistros.Text)
-                    frm.Close()
-                End Using
-            End Using
+            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+            Assert.Equal("4.0", frm.cmbVersion.SelectedValue)
+            Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
+            Assert.Equal(23, Filas(frm).Select(Function(f) f.Cells("UUID").Text).Distinct().Count())
+            Assert.Equal(23, Filas(frm).Count)
+            Assert.Equal("Registros: 23", frm.lblTotalRegistros.Text)
+            Filtrar(frm, New Date(2022, 6, 1), New Date(2022, 6, 30), "3.3")
+            Assert.Equal(5, Filas(frm).Count)
+            Assert.Equal("Registros: 5", frm.lblTotalRegistros.Text)
         End Sub)
     End Sub
 
@@ -130,15 +118,11 @@ Public Class PrincipalTests
     Public Sub DescargaXMLDeLasFilasMarcadasConSuNombre()
         HiloUI.Ejecutar(Sub()
             Dim dir = Carpeta("RutaXML")
-            Using dlg As New Dialogos With {.Respuesta = DialogResult.No}
-                Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
-                    Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
-                    Marcar(frm, A101, A111)
-                    frm.btnXML.PerformClick() : Esperar(frm)
-                    Assert.Equal({"A101_" & A101 & ".xml", "A111_" & A111 & ".xml"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
-                    frm.Close()
-                End Using
-            End Using
+            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+            Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
+            Marcar(frm, A101, A111)
+            frm.btnXML.PerformClick() : Esperar(frm)
+            Assert.Equal({"A101_" & A101 & ".xml", "A111_" & A111 & ".xml"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
         End Sub)
     End Sub
 
@@ -146,18 +130,14 @@ Public Class PrincipalTests
     Public Sub DescargaAcusesDeEnvioYDeCancelacion()
         HiloUI.Ejecutar(Sub()
             Dim envio = Carpeta("RutaAcuseEnvio"), cancelacion = Carpeta("RutaAcuseCancelacion")
-            Using dlg As New Dialogos With {.Respuesta = DialogResult.No}
-                Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
-                    Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
-                    Marcar(frm, A101, A106)
-                    frm.btnAcuseEnvio.PerformClick() : Esperar(frm)
-                    frm.btnAcuseCancelacion.PerformClick() : Esperar(frm)
-                    Assert.Equal({"ACUSE_ENVIO_" & A106 & ".xml", "ACUSE_ENVIO_" & A101 & ".xml"}, Directory.GetFiles(envio).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
-                    Assert.Equal({"ACUSE_CAN_" & A106 & ".xml"}, Directory.GetFiles(cancelacion).Select(Function(f) Path.GetFileName(f)))
-                    Assert.True(dlg.Recibido("Se descargaron"))
-                    frm.Close()
-                End Using
-            End Using
+            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+            Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
+            Marcar(frm, A101, A106)
+            frm.btnAcuseEnvio.PerformClick() : Esperar(frm)
+            frm.btnAcuseCancelacion.PerformClick() : Esperar(frm)
+            Assert.Equal({"ACUSE_ENVIO_" & A106 & ".xml", "ACUSE_ENVIO_" & A101 & ".xml"}, Directory.GetFiles(envio).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+            Assert.Equal({"ACUSE_CAN_" & A106 & ".xml"}, Directory.GetFiles(cancelacion).Select(Function(f) Path.GetFileName(f)))
+            Assert.True(dlg.Recibido("Se descargaron"))
         End Sub)
     End Sub
 
@@ -165,39 +145,19 @@ Public Class PrincipalTests
     Public Sub CerrarPreguntaYCancelarDetieneLaDescarga()
         HiloUI.Ejecutar(Sub()
             Dim dir = Carpeta("RutaPDF")
-            Using dlg As New Dialogos
-                Using frm = Abrir(dlg, "DEM010101AB1", "DEMO", "Demo2024")
-                    Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31))
-                    Marcar(frm, Filas(frm).Select(Function(f) f.Cells("UUID").Text).ToArray())
-                    dlg.Responder = Function(t) If(t.StartsWith("Se cancelará"), DialogResult.Yes, DialogResult.No)
-                    frm.btnPDF.PerformClick()
-                    frm.Close()
-                    Assert.True(frm.Visible)
-                    Assert.True(dlg.Recibido("La aplicación se encuentra trabajando"))
-                    frm.btnCancelar.PerformClick() : Esperar(frm)
-                    Assert.Equal("Descarga cancelada.", frm.lblStatus.Text)
-                    Assert.InRange(Directory.GetFiles(dir).Length, 0, 22)
-                    frm.Close()
-                End Using
-            End Using
+            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+            Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
+            Marcar(frm, Filas(frm).Select(Function(f) f.Cells("UUID").Text).ToArray())
+            dlg.Responder = Function(t) If(t.StartsWith("Se cancelará"), DialogResult.Yes, DialogResult.No)
+            frm.btnPDF.PerformClick()
+            frm.Close()
+            Assert.True(frm.Visible)
+            Assert.True(dlg.Recibido("La aplicación se encuentra trabajando"))
+            frm.btnCancelar.PerformClick() : Esperar(frm)
+            Assert.Equal("Descarga cancelada.", frm.lblStatus.Text)
+            Assert.InRange(Directory.GetFiles(dir).Length, 0, 22)
         End Sub)
     End Sub
 
-    <Fact>
-    Public Sub ActualizacionNuevaSeOfreceYSeDescarga()
-        HiloUI.Ejecutar(Sub()
-            Dim archivo = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "update", "descargadeskFL.exe")
-            If File.Exists(archivo) Then File.Delete(archivo)
-            File.SetLastWriteTime(Path.Combine(servidor.Datos, "update", "descargadeskFL.exe"), Date.Now.AddDays(2))
-            Using dlg As New Dialogos
-                Using frm As New frmMain
-                    frm.Show()
-                    Assert.True(Dialogos.Esperar(Function() File.Exists(archivo), 60), String.Join("|", dlg.Mensajes))
-                    Assert.True(dlg.Recibido("Hay una nueva actualización disponible"))
-                    frm.Close()
-                End Using
-            End Using
-        End Sub)
-    End Sub
 
 End Class

@@ -36,7 +36,30 @@ Public Class ServidorFixture
         For Each d In Directory.GetDirectories(origen) : Copiar(d, Path.Combine(destino, Path.GetFileName(d))) : Next
     End Sub
 
+    Private ventana As frmMain
+    Public Property Dlg As Dialogos
+
+    ''' <summary>
+    ''' La ventana principal con la sesión de DEMO (matriz), abierta una vez para las pruebas que la
+    ''' usan: bajo Mono, la primera llamada de los clientes WCF de una segunda ventana principal en el
+    ''' mismo proceso puede quedarse esperando.
+    ''' </summary>
+    Public Function Sesion() As frmMain
+        Dialogo()
+        If ventana Is Nothing OrElse ventana.IsDisposed OrElse Not ventana.Visible Then ventana = PrincipalTests.Abrir(Dlg, "DEM010101AB1", "DEMO", "Demo2024")
+        Dialogo()
+        Return ventana
+    End Function
+
+    ''' <summary>El único Dialogos del hilo de las ventanas, sin mensajes y con la respuesta No.</summary>
+    Public Function Dialogo() As Dialogos
+        If Dlg Is Nothing Then Dlg = New Dialogos
+        Dlg.Mensajes.Clear() : Dlg.Responder = Nothing : Dlg.Respuesta = DialogResult.No
+        Return Dlg
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        If Dlg IsNot Nothing Then Dlg.Dispose()
         If Not proceso.HasExited Then proceso.Kill()
         Directory.Delete(Datos, True)
     End Sub

@@ -1,0 +1,43 @@
+<Assembly: TestCollectionOrderer("DescargaDesk.Tests.OrdenDeColecciones", "DescargaDesk.Tests")>
+''' <summary>
+''' Las pruebas cuyo trabajo termina con Application.Exit (el reinicio de "Valores por defecto" y la
+''' actualización descargada): van en la última colección, después de la sesión compartida.
+''' </summary>
+<CollectionDefinition("Ultimas")>
+Public Class UltimasCollection
+    Implements ICollectionFixture(Of ServidorFixture)
+End Class
+
+''' <summary>Ordena las colecciones por nombre: "Servidor" antes que "Ultimas".</summary>
+Public Class OrdenDeColecciones
+    Implements ITestCollectionOrderer
+    Public Function OrderTestCollections(colecciones As IEnumerable(Of Abstractions.ITestCollection)) As IEnumerable(Of Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return colecciones.OrderBy(Function(c) c.DisplayName, StringComparer.Ordinal)
+    End Function
+End Class
+
+<Collection("Ultimas")>
+Public Class ActualizacionTests
+    Private ReadOnly servidor As ServidorFixture
+
+    Public Sub New(servidor As ServidorFixture)
+        Me.servidor = servidor
+    End Sub
+
+    <Fact>
+    Public Sub ActualizacionNuevaSeOfreceYSeDescarga()
+        HiloUI.Ejecutar(Sub()
+            Dim archivo = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "update", "descargadeskFL.exe")
+            If File.Exists(archivo) Then File.Delete(archivo)
+            File.SetLastWriteTime(Path.Combine(servidor.Datos, "update", "descargadeskFL.exe"), Date.Now.AddDays(2))
+            Dim dlg = servidor.Dialogo()
+            dlg.Respuesta = DialogResult.Yes
+            Using frm As New frmMain
+                frm.Show()
+                Assert.True(Dialogos.Esperar(Function() File.Exists(archivo), 60), String.Join("|", dlg.Mensajes))
+                Assert.True(dlg.Recibido("Hay una nueva actualización disponible"))
+                frm.Close()
+            End Using
+        End Sub)
+    End Sub
+End Class
