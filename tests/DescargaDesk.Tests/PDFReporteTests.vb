@@ -14,8 +14,7 @@ Public Class PDFReporteTests
 
     Public Sub New(servidor As ServidorFixture)
         Me.servidor = servidor
-        File.SetLastWriteTime(Path.Combine(servidor.Datos, "update", "descargadeskFL.exe"), Date.Now.AddYears(-1))
-        If File.Exists(Utilities.ConfigFile) Then File.Delete(Utilities.ConfigFile)
+        servidor.Reiniciar()
     End Sub
 
     ''' <summary>El texto de las páginas de un PDF (iTextSharp escribe el texto de sus fuentes base tal cual).</summary>
@@ -30,7 +29,7 @@ Public Class PDFReporteTests
 
     Private Function PDF(version As String, inicio As Date, fin As Date, ParamArray uuids As String()) As Dictionary(Of String, String)
         Dim dir = P.Carpeta("RutaPDF")
-        Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+        Dim frm = servidor.Sesion()
         P.Filtrar(frm, inicio, fin, version)
         P.Marcar(frm, uuids)
         frm.btnPDF.PerformClick() : P.Esperar(frm)

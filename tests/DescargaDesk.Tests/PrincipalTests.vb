@@ -9,8 +9,7 @@ Public Class PrincipalTests
 
     Public Sub New(servidor As ServidorFixture)
         Me.servidor = servidor
-        File.SetLastWriteTime(Path.Combine(servidor.Datos, "update", "descargadeskFL.exe"), Date.Now.AddYears(-1))
-        If File.Exists(Utilities.ConfigFile) Then File.Delete(Utilities.ConfigFile)
+        servidor.Reiniciar()
     End Sub
 
     ''' <summary>Arranca frmMain como lo hace el programa y entra con esas credenciales.</summary>
@@ -92,7 +91,7 @@ Public Class PrincipalTests
     <Fact>
     Public Sub ListaPorPaginasYPorVersion()
         HiloUI.Ejecutar(Sub()
-            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+            Dim frm = servidor.Sesion()
             Assert.Equal("4.0", frm.cmbVersion.SelectedValue)
             Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
             Assert.Equal(23, Filas(frm).Select(Function(f) f.Cells("UUID").Text).Distinct().Count())
@@ -118,7 +117,7 @@ Public Class PrincipalTests
     Public Sub DescargaXMLDeLasFilasMarcadasConSuNombre()
         HiloUI.Ejecutar(Sub()
             Dim dir = Carpeta("RutaXML")
-            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+            Dim frm = servidor.Sesion()
             Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
             Marcar(frm, A101, A111)
             frm.btnXML.PerformClick() : Esperar(frm)

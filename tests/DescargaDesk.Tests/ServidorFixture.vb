@@ -58,6 +58,12 @@ Public Class ServidorFixture
         Return Dlg
     End Function
 
+    ' Antes de cada prueba: sin rutas configuradas y sin actualización más nueva que el programa.
+    Public Sub Reiniciar()
+        File.SetLastWriteTime(Path.Combine(Datos, "update", "descargadeskFL.exe"), Date.Now.AddYears(-1))
+        If File.Exists(Utilities.ConfigFile) Then File.Delete(Utilities.ConfigFile)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Dlg IsNot Nothing Then Dlg.Dispose()
         If Not proceso.HasExited Then proceso.Kill()
