@@ -25,7 +25,6 @@ Public Class frmDownload
             Utilities.ErrHandler(ex, "")
         Finally
             Me.Close()
-            MyBase.Dispose()
         End Try
     End Sub
     Private Sub DownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)

@@ -154,6 +154,7 @@ Public Class frmMain
                         If (IO.File.Exists(filename)) Then
                             Process.Start(filename)
                             Application.Exit()
+                            Exit Sub
                         End If
                     End If
                 End If
@@ -421,11 +422,11 @@ Public Class frmMain
                     Next
 
                     If (existMsg) Then
-                        MostrarMensaje(String.Format("Se descargaron {0}/{1} comprobantes, verifique el estado de los comprobantes.", pbStatus.Value, totalRegistrosSeleccionados))
+                        MostrarMensaje(String.Format("Se descargaron {0}/{1} comprobantes, verifique el estado de los comprobantes.", Me.Invoke(New Func(Of Integer)(Function() pbStatus.Value)), totalRegistrosSeleccionados))
                     End If
             End Select
 
-            If (pbStatus.Value > 0) Then
+            If (Me.Invoke(New Func(Of Integer)(Function() pbStatus.Value)) > 0) Then
                 If (MessageBox.Show("Operación realizada, ¿Mostrar en carpeta?",
                                     "¡Notificación!",
                                     MessageBoxButtons.YesNo,

@@ -54,6 +54,21 @@ Public Class Dialogos
         Return condicion()
     End Function
 
+    ''' <summary>Los procesos cuya línea de órdenes contiene ese texto: bajo Mono, un .exe que el
+    ''' programa inicia corre como "mono &lt;exe&gt; &lt;argumentos&gt;".</summary>
+    Public Shared Function Procesos(texto As String) As List(Of Process)
+        Dim lista As New List(Of Process)
+        For Each d In Directory.GetDirectories("/proc")
+            Dim id As Integer
+            If Not Integer.TryParse(Path.GetFileName(d), id) Then Continue For
+            Try
+                If File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " "c).Contains(texto) Then lista.Add(Process.GetProcessById(id))
+            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException OrElse TypeOf ex Is ArgumentException
+            End Try
+        Next
+        Return lista
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         tmr.Dispose()
     End Sub

@@ -126,6 +126,21 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
+    Public Sub MostrarEnCarpetaAbreElExploradorEnEsaCarpeta()
+        HiloUI.Ejecutar(Sub()
+            Dim dir = Carpeta("RutaXML")
+            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
+            Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
+            Marcar(frm, A101)
+            dlg.Respuesta = DialogResult.Yes
+            frm.btnXML.PerformClick() : Esperar(frm)
+            Assert.True(Dialogos.Esperar(Function() Dialogos.Procesos("explorer.exe " & dir).Any(), 20), String.Join("|", dlg.Mensajes))
+            Assert.Equal({"Operación realizada, ¿Mostrar en carpeta?"}, dlg.Mensajes)
+            For Each p In Dialogos.Procesos("explorer.exe " & dir) : p.Kill() : Next
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DescargaAcusesDeEnvioYDeCancelacion()
         HiloUI.Ejecutar(Sub()
             Dim envio = Carpeta("RutaAcuseEnvio"), cancelacion = Carpeta("RutaAcuseCancelacion")
@@ -136,7 +151,7 @@ Public Class PrincipalTests
             frm.btnAcuseCancelacion.PerformClick() : Esperar(frm)
             Assert.Equal({"ACUSE_ENVIO_" & A106 & ".xml", "ACUSE_ENVIO_" & A101 & ".xml"}, Directory.GetFiles(envio).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
             Assert.Equal({"ACUSE_CAN_" & A106 & ".xml"}, Directory.GetFiles(cancelacion).Select(Function(f) Path.GetFileName(f)))
-            Assert.True(dlg.Recibido("Se descargaron"))
+            Assert.True(dlg.Recibido("Se descargaron 1/2 comprobantes"), String.Join("|", dlg.Mensajes))
         End Sub)
     End Sub
 

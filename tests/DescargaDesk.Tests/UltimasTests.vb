@@ -25,7 +25,7 @@ Public Class ActualizacionTests
     End Sub
 
     <Fact>
-    Public Sub ActualizacionNuevaSeOfreceYSeDescarga()
+    Public Sub ActualizacionNuevaSeDescargaSeIniciaYElProgramaTermina()
         HiloUI.Ejecutar(Sub()
             Dim archivo = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "update", "descargadeskFL.exe")
             If File.Exists(archivo) Then File.Delete(archivo)
@@ -34,9 +34,13 @@ Public Class ActualizacionTests
             dlg.Respuesta = DialogResult.Yes
             Using frm As New frmMain
                 frm.Show()
-                Assert.True(Dialogos.Esperar(Function() File.Exists(archivo), 60), String.Join("|", dlg.Mensajes))
+                ' Descargada, el programa inicia el sustituto del instalador y termina (Application.Exit).
+                Assert.True(Dialogos.Esperar(Function() Dialogos.Procesos("descargadeskFL.exe").Any(), 60), String.Join("|", dlg.Mensajes))
+                Assert.True(File.Exists(archivo))
                 Assert.True(dlg.Recibido("Hay una nueva actualización disponible"))
-                frm.Close()
+                Assert.True(Dialogos.Esperar(Function() frm.IsDisposed OrElse Not frm.Visible, 10))
+                Assert.False(Application.OpenForms.OfType(Of frmLogin).Any())
+                For Each p In Dialogos.Procesos("descargadeskFL.exe") : p.Kill() : Next
             End Using
         End Sub)
     End Sub
