@@ -435,13 +435,13 @@ Public Class frmMain
                                     MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes) Then
                     Select Case e.Argument
                         Case TipoArchivo.XML
-                            Process.Start("explorer.exe", XMLDir)
+                            Process.Start("explorer.exe", XMLDir.Replace("\"c, IO.Path.DirectorySeparatorChar))
                         Case TipoArchivo.PDF
-                            Process.Start("explorer.exe", PDFDir)
+                            Process.Start("explorer.exe", PDFDir.Replace("\"c, IO.Path.DirectorySeparatorChar))
                         Case TipoArchivo.AcuseEnvio
-                            Process.Start("explorer.exe", AcuseDir)
+                            Process.Start("explorer.exe", AcuseDir.Replace("\"c, IO.Path.DirectorySeparatorChar))
                         Case TipoArchivo.AcuseCancelacion
-                            Process.Start("explorer.exe", CancelacionDir)
+                            Process.Start("explorer.exe", CancelacionDir.Replace("\"c, IO.Path.DirectorySeparatorChar))
                     End Select
                 End If
 
@@ -599,7 +599,7 @@ Public Class frmMain
                                    MessageBoxIcon.Question,
                                    MessageBoxDefaultButton.Button1,
                                    MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes) Then
-                    Process.Start("explorer.exe", ReporteDir)
+                    Process.Start("explorer.exe", ReporteDir.Replace("\"c, IO.Path.DirectorySeparatorChar))
                 End If
             End With
 

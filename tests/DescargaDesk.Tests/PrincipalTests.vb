@@ -129,6 +129,7 @@ Public Class PrincipalTests
     Public Sub MostrarEnCarpetaAbreElExploradorEnEsaCarpeta()
         HiloUI.Ejecutar(Sub()
             Dim dir = Carpeta("RutaXML")
+            Utilities.AgregarEntradaConfig("RutaXML", dir.TrimEnd("/"c) & "\")
             Dim frm = servidor.Sesion(), dlg = servidor.Dlg
             Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
             Marcar(frm, A101)
