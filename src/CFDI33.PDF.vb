@@ -236,35 +236,35 @@ Partial Public Class PDF33
         pdfTable.AddCell(
             TextCell(text:=" ", horizontalAlignment:=LEFT, fontSize:=7.0, fontStyle:=REGULAR,
                      foreColor:=BLACK, backgroundColor:=PDFLayout.Conceptos.ColorFondo,
-                     border:=NOBORDERS, borderWidth:=1, borderColor:=GRAY,
+                     border:=border, borderWidth:=1, borderColor:=GRAY,
                      paddingLeft:=2.0F, paddingTop:=0.0F, paddingRight:=2.0F, paddingBottom:=2.0F,
                      colSpan:=1))
 
         pdfTable.AddCell(
             TextCell(text:=" ", horizontalAlignment:=LEFT, fontSize:=7.0, fontStyle:=REGULAR,
                      foreColor:=BLACK, backgroundColor:=PDFLayout.Conceptos.ColorFondo,
-                     border:=NOBORDERS, borderWidth:=1, borderColor:=GRAY,
+                     border:=border, borderWidth:=1, borderColor:=GRAY,
                      paddingLeft:=2.0F, paddingTop:=0.0F, paddingRight:=2.0F, paddingBottom:=2.0F,
                      colSpan:=1))
 
         pdfTable.AddCell(
             TextCell(text:=" ", horizontalAlignment:=LEFT, fontSize:=7.0, fontStyle:=REGULAR,
                      foreColor:=BLACK, backgroundColor:=PDFLayout.Conceptos.ColorFondo,
-                     border:=NOBORDERS, borderWidth:=1, borderColor:=GRAY,
+                     border:=border, borderWidth:=1, borderColor:=GRAY,
                      paddingLeft:=2.0F, paddingTop:=0.0F, paddingRight:=2.0F, paddingBottom:=2.0F,
                      colSpan:=1))
 
         pdfTable.AddCell(
             TextCell(text:=" ", horizontalAlignment:=LEFT, fontSize:=7.0, fontStyle:=REGULAR,
                      foreColor:=BLACK, backgroundColor:=PDFLayout.Conceptos.ColorFondo,
-                     border:=NOBORDERS, borderWidth:=1, borderColor:=GRAY,
+                     border:=border, borderWidth:=1, borderColor:=GRAY,
                      paddingLeft:=2.0F, paddingTop:=0.0F, paddingRight:=2.0F, paddingBottom:=2.0F,
                      colSpan:=1))
 
         pdfTable.AddCell(
             TextCell(text:=" ", horizontalAlignment:=LEFT, fontSize:=7.0, fontStyle:=REGULAR,
                      foreColor:=BLACK, backgroundColor:=PDFLayout.Conceptos.ColorFondo,
-                     border:=NOBORDERS, borderWidth:=1, borderColor:=GRAY,
+                     border:=border, borderWidth:=1, borderColor:=GRAY,
                      paddingLeft:=2.0F, paddingTop:=0.0F, paddingRight:=2.0F, paddingBottom:=2.0F,
                      colSpan:=1))
 
@@ -397,8 +397,8 @@ Partial Public Class PDF33
                 ' Identity-H encoding with the font embedded lets any Unicode character in the
                 ' text be drawn from the embedded glyphs.
                 Dim baseFont As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.CreateFont("c:\windows\fonts\arial.ttf", iTextSharp.text.pdf.BaseFont.IDENTITY_H, iTextSharp.text.pdf.BaseFont.EMBEDDED)
-                font = New iTextSharp.text.Font(baseFont, 7.0, fontStyle)
-                If foreColor <> BLACK AndAlso foreColor <> WHITE Then
+                font = New iTextSharp.text.Font(baseFont, fontSize, fontStyle)
+                If foreColor <> BLACK Then
                     If foreColor.Length = 6 AndAlso Left2(foreColor, 1) <> "#" Then
                         foreColor = "#" & foreColor
                     End If
@@ -425,7 +425,7 @@ Partial Public Class PDF33
             .BorderWidth = borderWidth
             .BorderColor = GetColor(borderColor)
             .HorizontalAlignment = horizontalAlignment
-            .VerticalAlignment = iTextSharp.text.Element.ALIGN_CENTER
+            .VerticalAlignment = iTextSharp.text.Element.ALIGN_MIDDLE
             .PaddingLeft = paddingLeft
             .PaddingTop = paddingTop
             .PaddingRight = paddingRight
