@@ -880,9 +880,9 @@ Public Class Catalogos40
             If Not String.IsNullOrEmpty(PatenteAduanal.Fin_de_vigencia_de_la_patente) Then Date.TryParse(PatenteAduanal.Fin_de_vigencia_de_la_patente, FechaFin)
 
             ' Both bounds are inclusive and are compared with the current local time of day. An
-            ' end date written without a time parses to midnight, so the patent is already
-            ' rejected during the rest of that last day.
-            If Date.Now >= FechaInicio And Date.Now <= FechaFin Then
+            ' end date written without a time parses to midnight and is taken as the whole of
+            ' that last day, so the patent is still accepted until the day ends.
+            If Date.Now >= FechaInicio And (Date.Now <= FechaFin Or (FechaFin.TimeOfDay = TimeSpan.Zero And Date.Today <= FechaFin)) Then
                 'Perfecta vigencia
             Else
                 PatenteAduanal = Nothing
@@ -899,12 +899,12 @@ Public Class Catalogos40
         Dim NumPedimentoAduana = GetV4_c_NumPedimentoAduanas.Find(Function(x) x.Patente = Utilities.CStr2(patente, "") And x.Ejercicio = Utilities.CStr2(ejercicio, "") And x.c_Aduana = Utilities.CStr2(aduana, ""))
         If Not NumPedimentoAduana Is Nothing Then
             ' This uses the same default window and the same Date.TryParse rules as
-            ' GetPatenteAduanal, including the inclusive bounds and the midnight end.
+            ' GetPatenteAduanal, including the inclusive bounds and the whole-day end.
             Dim FechaInicio As Date = Date.Now.AddDays(-1)
             Dim FechaFin As Date = FechaInicio.AddDays(5000)
             If Not String.IsNullOrEmpty(NumPedimentoAduana.Fecha_inicio_de_vigencia) Then Date.TryParse(NumPedimentoAduana.Fecha_inicio_de_vigencia, FechaInicio)
             If Not String.IsNullOrEmpty(NumPedimentoAduana.Fecha_fin_de_vigencia) Then Date.TryParse(NumPedimentoAduana.Fecha_fin_de_vigencia, FechaFin)
-            If Date.Now >= FechaInicio And Date.Now <= FechaFin Then
+            If Date.Now >= FechaInicio And (Date.Now <= FechaFin Or (FechaFin.TimeOfDay = TimeSpan.Zero And Date.Today <= FechaFin)) Then
                 'Perfecta vigencia
             Else
                 NumPedimentoAduana = Nothing
