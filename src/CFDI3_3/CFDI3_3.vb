@@ -11,6 +11,7 @@ Namespace CFDI3_3
         <XmlElement("CfdiRelacionado")> Public Property CfdiRelacionado As List(Of CfdiRelacionado)
     End Class
     Public Class CfdiRelacionado
+        <XmlIgnore> Public Property ID As String
         <XmlAttribute> Public Property UUID As String
     End Class
 

@@ -241,7 +241,7 @@ Public Class Comprobante40
             ' attribute.
             If Not Me.Complemento.Nomina Is Nothing Then
                 xmlnamespaces.Add("nomina12", "http://www.sat.gob.mx/nomina12")
-                Me.schemaLocation = String.Format("{0} {1}", Me.schemaLocation, "http://www.sat.gob.mx/nomina http://www.sat.gob.mx/sitio_internet/cfd/nomina/nomina12.xsd")
+                Me.schemaLocation = String.Format("{0} {1}", Me.schemaLocation, "http://www.sat.gob.mx/nomina12 http://www.sat.gob.mx/sitio_internet/cfd/nomina/nomina12.xsd")
             End If
             If Not Me.Complemento.ComercioExterior Is Nothing Then
                 xmlnamespaces.Add("cce11", "http://www.sat.gob.mx/ComercioExterior11")
@@ -1190,7 +1190,7 @@ Public Class Comprobante40
                     If Not oCfdiRelacionados.CfdiRelacionado Is Nothing Then
                         If oCfdiRelacionados.CfdiRelacionado.Count > 0 Then
                             i = 1
-                            For Each oCfdiR In Me.CfdiRelacionados
+                            For Each oCfdiR In oCfdiRelacionados.CfdiRelacionado
                                 oCfdiR.ID = i.ToString
                                 i += 1
                             Next
