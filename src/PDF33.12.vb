@@ -72,9 +72,9 @@ Partial Public Class PDF33
                     .AddCell(TextCell(cdc.folioOperacion, 1, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, WWW, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     .AddCell(TextCell(Dec2Str(cdc.valorUnitario, DecimalDigits, CurrencySymbol, False), 1, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, WWW, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     .AddCell(TextCell(Dec2Str(cdc.importe, DecimalDigits, CurrencySymbol, False), 1, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, WWW, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                    ' Two-column-free grid rule: the ten cells above plus this optional one are
-                    ' what fill a concept row, so any cell added or dropped here changes where the
-                    ' next concept's cells land.
+                    ' Two-column-free grid rule: the nine cells above plus this one, blank when
+                    ' there are no tax entries, are what fill a concept row, so any cell added or
+                    ' dropped here changes where the next concept's cells land.
                     If cdc.Determinados IsNot Nothing AndAlso cdc.Determinados.Count > 0 Then
                         Dim s As New StringBuilder
                         For Each dt As Determinado In cdc.Determinados
@@ -90,6 +90,8 @@ Partial Public Class PDF33
                         ' All tax entries of one concept go into a single cell of the last column
                         ' instead of extra rows.
                         .AddCell(TextCell(s.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, WWW, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    Else
+                        .AddCell(TextCell("", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, WWW, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     End If
                 Next
             End If
