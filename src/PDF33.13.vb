@@ -88,9 +88,9 @@ Partial Public Class PDF33
                             .AddCell(TextCell(oCon.folioOperacion, 1, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                             .AddCell(TextCell(Dec2Str(oCon.valorUnitario, DecimalDigits, CurrencySymbol, False), 1, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                             .AddCell(TextCell(Dec2Str(oCon.importe, DecimalDigits, CurrencySymbol, False), 1, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
-                            ' A concept whose Determinados is missing or empty adds no cell for
-                            ' that column.
-                            If oCon.Determinados IsNot Nothing Then
+                            ' A concept whose Determinados is missing or empty adds an empty cell
+                            ' for that column.
+                            If oCon.Determinados IsNot Nothing AndAlso oCon.Determinados.Count > 0 Then
                                 If oCon.Determinados.Count > 0 Then
                                     ' All Determinados entries of one concept go into a single
                                     ' cell as one multiline string. Each entry adds a "Details:"
@@ -105,6 +105,8 @@ Partial Public Class PDF33
                                     Next
                                     .AddCell(TextCell(strDetalle.ToString, 0, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                                 End If
+                            Else
+                                .AddCell(TextCell("", 0, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                             End If
                         Next
                     End If
