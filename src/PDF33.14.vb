@@ -215,9 +215,9 @@ Partial Public Class PDF33
                             End With
                             .AddCell(tbl3)
 
-                            ' When Traslados is Nothing, the fourth column shows the concept's
+                            ' When Traslados is Nothing or empty, the fourth column shows the concept's
                             ' Importe instead of a tax breakdown.
-                            If cecc.Traslados IsNot Nothing Then
+                            If cecc.Traslados IsNot Nothing AndAlso cecc.Traslados.Count > 0 Then
                                 If cecc.Traslados.Count > 0 Then
                                     Dim sb As New StringBuilder
                                     For Each ccet As CFDI3_3.EstadoDeCuentaCombustibleConceptoEstadoDeCuentaCombustibleTraslado In cecc.Traslados
