@@ -114,6 +114,8 @@ Partial Public Class PDF33
                                     tstr.Append(" ").Append(IIf(Lang = LangSel.SPA, "Importe - ", "Amount - ")).Append(Dec2Str(s.Importe, DecimalDigits, CurrencySymbol)).AppendLine()
                                 Next
                                 ct.AddCell(TextCell(tstr.ToString(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                            Else
+                                ct.AddCell(TextCell(Dec2Str(sc.Importe, DecimalDigits, CurrencySymbol), 1, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                         Else
                             ct.AddCell(TextCell(Dec2Str(sc.Importe, DecimalDigits, CurrencySymbol), 1, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
