@@ -36,8 +36,8 @@ Partial Public Class PDF33
             .AddCell(TextCell(c.Complemento.parcialesconstruccion.NumPerLicoAut, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, ALLBORDERS, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
 
-            ' Without a property there is no address cell, so the value row ends after the permit
-            ' number.
+            ' Without a property a single-space cell takes the address column, so the value row
+            ' stays complete.
             If c.Complemento.parcialesconstruccion.Inmueble IsNot Nothing Then
                 Dim inmueble = New Text.StringBuilder
                 With inmueble
@@ -66,6 +66,8 @@ Partial Public Class PDF33
                 ' Trim is needed because of the line break added before the street.
                 .AddCell(TextCell(inmueble.ToString.Trim, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, ALLBORDERS, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
+            Else
+                .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, ALLBORDERS, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
             End If
 
         End With
