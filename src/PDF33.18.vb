@@ -137,7 +137,7 @@ Partial Public Class PDF33
     ''' </summary>
     Private Function GetPdfArrendamientoEnFideicomiso(c As Retenciones1) As PdfPTable
         Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
-        Dim tbl As PdfPTable = NewPdfTable(572, {150, 472}, 0, 0, False)
+        Dim tbl As PdfPTable = NewPdfTable(572, {150, 422}, 0, 0, False)
         With tbl
             ' The title spans every column. Each field below must add exactly one label cell
             ' and one value cell.
