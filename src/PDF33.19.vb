@@ -318,13 +318,13 @@ Partial Public Class PDF33
                     .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
 
-                If Not Utilities.CStr2(c.Complemento.Detallista.seller.alternatePartyIdentification.type, "") = "" Then
+                If Not c.Complemento.Detallista.seller.alternatePartyIdentification Is Nothing AndAlso Not Utilities.CStr2(c.Complemento.Detallista.seller.alternatePartyIdentification.type, "") = "" Then
                     t510.AddCell(TextCell(c.Complemento.Detallista.seller.alternatePartyIdentification.type.ToString(), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 Else
                     .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
 
-                If Not Utilities.CStr2(c.Complemento.Detallista.seller.alternatePartyIdentification.Value, "") = "" Then
+                If Not c.Complemento.Detallista.seller.alternatePartyIdentification Is Nothing AndAlso Not Utilities.CStr2(c.Complemento.Detallista.seller.alternatePartyIdentification.Value, "") = "" Then
                     t510.AddCell(TextCell(c.Complemento.Detallista.seller.alternatePartyIdentification.Value.ToString(), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 Else
                     .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
@@ -336,7 +336,7 @@ Partial Public Class PDF33
 
         'Grupo 9
         Dim t512 As PdfPTable
-        If Not c.Complemento.Detallista.buyer Is Nothing Then
+        If Not c.Complemento.Detallista.shipTo Is Nothing Then
             t512 = NewPdfTable(572, New Single() {100, 100, 200, 120, 52}, 7, 0, False)
             With t512
                 Dim cuantos As Integer
@@ -455,6 +455,9 @@ Partial Public Class PDF33
                     Else
                         .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     End If
+                Else
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
                 If Not ic.nameAndAddress Is Nothing Then
                     If Not Utilities.CStr2(c.Complemento.Detallista.InvoiceCreator.nameAndAddress.name, "") = "" Then
@@ -477,6 +480,11 @@ Partial Public Class PDF33
                     Else
                         .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     End If
+                Else
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
             End With
             t.AddCell(t522)
@@ -507,6 +515,8 @@ Partial Public Class PDF33
                                 Next
                                 Dim ct As New PdfPCell(t268)
                                 .AddCell(TextCell(s.ToString(), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                            Else
+                                .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                         Else
                             .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
@@ -551,7 +561,7 @@ Partial Public Class PDF33
                 .AddCell(TextCell(CStr(IIf(Lang = PDF33.LangSel.SPA, "Relación del tiempo de pago", "Payment Terms Relation Time")), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.BOLD, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
                 If Not c.Complemento.Detallista.paymentTerms.netPayment Is Nothing Then
-                    If Not c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod.timePeriodDue Is Nothing Then
+                    If Not c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod Is Nothing AndAlso Not c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod.timePeriodDue Is Nothing Then
                         If Not Utilities.CStr2(c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod.timePeriodDue.value, "") = "" Then
                             t535.AddCell(TextCell(CStr(c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod.timePeriodDue.value), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                         Else
@@ -574,6 +584,10 @@ Partial Public Class PDF33
                     Else
                         .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     End If
+                Else
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
 
                 If Not c.Complemento.Detallista.paymentTerms.discountPayment Is Nothing Then
@@ -589,6 +603,9 @@ Partial Public Class PDF33
                     Else
                         .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     End If
+                Else
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
 
                 ' paymentTermsEvent and PaymentTermsRelationTime are read directly from
@@ -1166,7 +1183,12 @@ Partial Public Class PDF33
                                             Else
                                                 .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             End If
+                                        Else
+                                            .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         End If
+                                    Else
+                                        .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                        .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                     End If
                                     If Not Utilities.CStr2(ac.allowanceChargeType, "") = "" Then
                                         .AddCell(TextCell(ac.allowanceChargeType.ToString(), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
@@ -1231,6 +1253,9 @@ Partial Public Class PDF33
                                         Else
                                             .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         End If
+                                    Else
+                                        .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                        .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                     End If
                                     If Not Utilities.CStr2(ti.taxCategory, "") = "" Then
                                         .AddCell(TextCell(ti.taxCategory.ToString(), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
