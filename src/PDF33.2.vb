@@ -153,7 +153,7 @@ Partial Public Class PDF33
             descripcion.AppendLine().Append(IIf(Lang = LangSel.SPA, "Partes:", "Parts:"))
             For Each conceptoParte As Parte In c.Conceptos(i).Partes
               descripcion.AppendLine().Append("    " & CStr(IIf(Lang = LangSel.SPA, "Parte: ", "Part ")).ToString()).Append(conceptoParte.Descripcion)
-              descripcion.AppendLine().Append("        " & CStr(IIf(Lang = LangSel.SPA, "Clave Prod. Serv.", "Product Service Key")) & " - ").Append(conceptoParte.ClaveProdServ).Append(" ").Append(DBCatalogos.GetClaveProdServ(conceptoParte.ClaveProdServ).Descripcion)
+              descripcion.AppendLine().Append("        " & CStr(IIf(Lang = LangSel.SPA, "Clave Prod. Serv.", "Product Service Key")) & " - ").Append(conceptoParte.ClaveProdServ).Append(" ").Append(If(DBCatalogos.GetClaveProdServ(conceptoParte.ClaveProdServ) IsNot Nothing, DBCatalogos.GetClaveProdServ(conceptoParte.ClaveProdServ).Descripcion, ""))
               If CStr2(conceptoParte.NoIdentificacion, "") <> "" Then
                 descripcion.AppendLine().Append("        " & CStr(IIf(Lang = LangSel.SPA, "No. Identificación", "Identification Number")) & " - ").Append(conceptoParte.NoIdentificacion)
               End If
