@@ -40,7 +40,7 @@ Partial Public Class PDF33
             End If
             If CStr2(c.Complemento.Intereseshipotecarios.PropDeducDelCredit, "") <> "" Then
                 .AddCell(TextCell(If(Lang = LangSel.SPA, "Proporción Deducible del Crédito", "Deductible Ratio of Credit"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                .AddCell(TextCell(Dec2Str(CDec(c.Complemento.Intereseshipotecarios.PropDeducDelCredit), DecimalDigits, CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr2(c.Complemento.Intereseshipotecarios.PropDeducDelCredit, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
             End If
             If CStr2(c.Complemento.Intereseshipotecarios.MontTotIntNominalesDev, "") <> "" Then
                 .AddCell(TextCell(If(Lang = LangSel.SPA, "Monto Total de Intereses Nominales Devengados", "Total Amount of Nominal Interest Accrued"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, wBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
