@@ -59,7 +59,7 @@ Partial Public Class PDF33
                 .AddCell(TextCell(IIf(Lang = LangSel.SPA, "TOTAL OPERACIÓN", "TOTAL OPERATION"), 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, 0, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0F, 2, 2, 1))
                 .AddCell(TextCell(Dec2Str(r.Totales.montoTotOperacion, DecimalDigits, CurrencySymbol, False), 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, 0, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0F, 2, 2, 1))
 
-                .AddCell(TextCell(IIf(Lang = LangSel.SPA, "TOTAL GRAVADO", "TOTAL SAVED"), 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, 0, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0F, 2, 2, 1))
+                .AddCell(TextCell(IIf(Lang = LangSel.SPA, "TOTAL GRAVADO", "TOTAL TAXED"), 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, 0, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0F, 2, 2, 1))
                 .AddCell(TextCell(Dec2Str(r.Totales.montoTotGrav, DecimalDigits, CurrencySymbol, False), 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, 0, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0F, 2, 2, 1))
 
                 .AddCell(TextCell(IIf(Lang = LangSel.SPA, "TOTAL EXENTO", "TOTAL EXEMPT"), 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, 0, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0F, 2, 2, 1))
