@@ -96,6 +96,7 @@ Partial Public Class PDF33
 
             If Not EsDIF Then
                 TblHeader = GetPdfHeader(c)
+                TblClienteDIF = Nothing
 
             ElseIf EsDIF = OneLine Then  'DIF
                 TblHeader = GetPdfHeaderDIF(c)
@@ -107,10 +108,15 @@ Partial Public Class PDF33
             If TblClienteDIF IsNot Nothing Then
                 page.Add(TblClienteDIF)
             End If
+            TblEtiquetasPersonalizadas = Nothing
+            TblEtiquetasPersonalizadasHeight = 0.0F
+            Dim RelacionadosHeight As Single = 0.0F
             If c.CfdiRelacionados Is Nothing = False Then
                 TblCFDIRelacionados = GetPdfCFDIRelacionados(c)
                 If TblCFDIRelacionados IsNot Nothing Then
                     page.Add(TblCFDIRelacionados)
+                    RelacionadosHeight = TblEtiquetasPersonalizadasHeight
+                    TblEtiquetasPersonalizadasHeight = 0.0F
                 End If
             End If
             If c IsNot Nothing Then
@@ -128,84 +134,84 @@ Partial Public Class PDF33
             If c.Complemento IsNot Nothing Then
                 If c.Complemento.Aerolineas IsNot Nothing Then
                     Dim tblAerolineas As PdfPTable = GetPdfAerolineas(c)
-                    ComplementosHeight = tblAerolineas.TotalHeight
+                    ComplementosHeight += tblAerolineas.TotalHeight
                     page.Add(tblAerolineas)
 
                 End If 'Aerolineas
 
                 If c.Complemento.CertificadoDestruccion IsNot Nothing Then
                     Dim tblCertificadoDestruccion As PdfPTable = GetPdfCertificadoDestruccion(c)
-                    ComplementosHeight = tblCertificadoDestruccion.TotalHeight
+                    ComplementosHeight += tblCertificadoDestruccion.TotalHeight
                     page.Add(tblCertificadoDestruccion)
 
                 End If 'CertificadoDestruccion
 
                 If c.Complemento.ComercioExterior IsNot Nothing Then
                     Dim tblComercioExterior As PdfPTable = GetPdfComercioExterior(c)
-                    ComplementosHeight = tblComercioExterior.TotalHeight
+                    ComplementosHeight += tblComercioExterior.TotalHeight
                     page.Add(tblComercioExterior)
                 End If 'ComercioExterior
 
                 If c.Complemento.ConsumoDeCombustibles IsNot Nothing Then
                     Dim tblConsumoDeCombustibles As PdfPTable = GetPdfConsumoDeCombustibles(c)
-                    ComplementosHeight = tblConsumoDeCombustibles.TotalHeight
+                    ComplementosHeight += tblConsumoDeCombustibles.TotalHeight
                     page.Add(tblConsumoDeCombustibles)
                 End If 'ConsumoDeCombustibles
 
                 If c.Complemento.ConsumoDeCombustibles11 IsNot Nothing Then
                     Dim tblConsumoDeCombustibles11 As PdfPTable = GetPdfConsumoDeCombustibles11(c)
-                    ComplementosHeight = tblConsumoDeCombustibles11.TotalHeight
+                    ComplementosHeight += tblConsumoDeCombustibles11.TotalHeight
                     page.Add(tblConsumoDeCombustibles11)
                 End If 'ConsumoDeCombustibles11
 
                 If c.Complemento.Detallista IsNot Nothing Then
                     Dim tblDetallista As PdfPTable = GetPdfDetallista(c)
-                    ComplementosHeight = tblDetallista.TotalHeight
+                    ComplementosHeight += tblDetallista.TotalHeight
                     page.Add(tblDetallista)
                 End If 'Detallista
 
                 If c.Complemento.Divisas IsNot Nothing Then
                     Dim tblDivisas As PdfPTable = GetPdfDivisas(c)
-                    ComplementosHeight = tblDivisas.TotalHeight
+                    ComplementosHeight += tblDivisas.TotalHeight
                     page.Add(tblDivisas)
                 End If 'Divisas
 
                 If c.Complemento.Donatarias IsNot Nothing Then
                     Dim tblDonatarias As PdfPTable = GetPdfDonatarias(c)
-                    ComplementosHeight = tblDonatarias.TotalHeight
+                    ComplementosHeight += tblDonatarias.TotalHeight
                     page.Add(tblDonatarias)
                 End If 'Donatarias
 
                 If c.Complemento.EstadoDeCuentaCombustible IsNot Nothing Then
                     Dim tblEstadoDeCuentaCombustible As PdfPTable = GetPdfEstadoDeCuentaCombustible(c)
-                    ComplementosHeight = tblEstadoDeCuentaCombustible.TotalHeight
+                    ComplementosHeight += tblEstadoDeCuentaCombustible.TotalHeight
                     page.Add(tblEstadoDeCuentaCombustible)
                 End If 'EstadoDeCuentaCombustible
 
                 'Se agrega al complemento de estado de cuenta de combustible 1.2
                 If c.Complemento.EstadoDeCuentaCombustible12 IsNot Nothing Then
                     Dim tblEstadoDeCuentaCombustible12 As PdfPTable = GetPdfEstadoDeCuentaCombustible12(c)
-                    ComplementosHeight = tblEstadoDeCuentaCombustible12.TotalHeight
+                    ComplementosHeight += tblEstadoDeCuentaCombustible12.TotalHeight
                     page.Add(tblEstadoDeCuentaCombustible12)
                 End If
 
                 If c.Complemento.ImpuestosLocales IsNot Nothing Then
                     Dim tblImpLocal As PdfPTable = GetPdfImpLocal(c)
-                    ComplementosHeight = tblImpLocal.TotalHeight
+                    ComplementosHeight += tblImpLocal.TotalHeight
                     page.Add(tblImpLocal)
 
                 End If 'ImpuestosLocales
 
                 If c.Complemento.INE IsNot Nothing Then
                     Dim tblINE As PdfPTable = GetPdfINE(c)
-                    ComplementosHeight = tblINE.TotalHeight
+                    ComplementosHeight += tblINE.TotalHeight
                     page.Add(tblINE)
 
                 End If 'INE
 
                 If c.Complemento.LeyendasFiscales IsNot Nothing Then
                     Dim tblLeyendasFiscales As PdfPTable = GetPdfLeyendasFiscales(c)
-                    ComplementosHeight = tblLeyendasFiscales.TotalHeight
+                    ComplementosHeight += tblLeyendasFiscales.TotalHeight
                     page.Add(tblLeyendasFiscales)
                 End If 'LeyendasFiscales
 
@@ -213,74 +219,74 @@ Partial Public Class PDF33
                     ' An empty payroll list adds no table and leaves ComplementosHeight unchanged.
                     If c.Complemento.Nomina.Count > 0 Then
                         Dim tblNomina As PdfPTable = GetPdfNomina(c)
-                        ComplementosHeight = tblNomina.TotalHeight
+                        ComplementosHeight += tblNomina.TotalHeight
                         page.Add(tblNomina)
                     End If
                 End If 'Nomina
 
                 If c.Complemento.NotariosPublicos IsNot Nothing Then
                     Dim tblNotariosPublicos As PdfPTable = GetPdfNotariosPublicos(c)
-                    ComplementosHeight = tblNotariosPublicos.TotalHeight
+                    ComplementosHeight += tblNotariosPublicos.TotalHeight
                     page.Add(tblNotariosPublicos)
                 End If 'NotariosPublicos
 
                 If c.Complemento.ObrasArteAntiguedades IsNot Nothing Then
                     Dim tblObrasArteAntiguedades As PdfPTable = GetPdfObrasArteAntiguedades(c)
-                    ComplementosHeight = tblObrasArteAntiguedades.TotalHeight
+                    ComplementosHeight += tblObrasArteAntiguedades.TotalHeight
                     page.Add(tblObrasArteAntiguedades)
                 End If 'ObrasArteAntiguedades
 
                 If c.Complemento.Pagos IsNot Nothing Then
                     Dim tblPagos As PdfPTable = GetPdfPagos(c)
-                    ComplementosHeight = tblPagos.TotalHeight
+                    ComplementosHeight += tblPagos.TotalHeight
                     page.Add(tblPagos)
                 End If 'Pagos
 
                 If c.Complemento.PagoEnEspecie IsNot Nothing Then
                     Dim tblPagoEnEspecie As PdfPTable = GetPdfPagoEnEspecie(c)
-                    ComplementosHeight = tblPagoEnEspecie.TotalHeight
+                    ComplementosHeight += tblPagoEnEspecie.TotalHeight
                     page.Add(tblPagoEnEspecie)
                 End If 'PagoEnEspecie
 
                 If c.Complemento.parcialesconstruccion IsNot Nothing Then
                     Dim tblparcialconstruccion As PdfPTable = GetPdfParcialesConstruccion(c)
-                    ComplementosHeight = tblparcialconstruccion.TotalHeight
+                    ComplementosHeight += tblparcialconstruccion.TotalHeight
                     page.Add(tblparcialconstruccion)
                 End If 'ParcialesConstruccion
 
                 If c.Complemento.PFintegranteCoordinado IsNot Nothing Then
                     Dim tblPfic As PdfPTable = GetPdfPFIC(c)
-                    ComplementosHeight = tblPfic.TotalHeight
+                    ComplementosHeight += tblPfic.TotalHeight
                     page.Add(tblPfic)
                 End If 'PFintegranteCoordinado
 
                 If c.Complemento.TuristaPasajeroExtranjero IsNot Nothing Then
                     Dim tblTuristaPasajeroExtranjero As PdfPTable = GetPdfTuristaPasajeroExtranjero(c)
-                    ComplementosHeight = tblTuristaPasajeroExtranjero.TotalHeight
+                    ComplementosHeight += tblTuristaPasajeroExtranjero.TotalHeight
                     page.Add(tblTuristaPasajeroExtranjero)
                 End If 'TuristaPasajeroExtranjero
 
                 If c.Complemento.ValesDeDespensa IsNot Nothing Then
                     Dim tblValesDeDespensa As PdfPTable = GetPdfValesDeDespensa(c)
-                    ComplementosHeight = tblValesDeDespensa.TotalHeight
+                    ComplementosHeight += tblValesDeDespensa.TotalHeight
                     page.Add(tblValesDeDespensa)
                 End If 'ValesDeDespensa
 
                 If c.Complemento.VehiculoUsado IsNot Nothing Then
                     Dim tblVehiculoUsado As PdfPTable = GetPdfVehiculoUsado(c)
-                    ComplementosHeight = tblVehiculoUsado.TotalHeight
+                    ComplementosHeight += tblVehiculoUsado.TotalHeight
                     page.Add(tblVehiculoUsado)
                 End If 'VehiculoUsado
 
                 If c.Complemento.RenovacionYSustitucionVehiculos IsNot Nothing Then
                     Dim tblRSV As PdfPTable = GetPdfRenovacionYSustitucionVehiculos(c)
-                    ComplementosHeight = tblRSV.TotalHeight
+                    ComplementosHeight += tblRSV.TotalHeight
                     page.Add(tblRSV)
                 End If 'RenovacionYSustitucionVehiculos
 
                 If c.Complemento.CartaPorte20 IsNot Nothing Then
                     Dim tblCP20 As PdfPTable = GetPdfcartaPorte20(c)
-                    ComplementosHeight = tblCP20.TotalHeight
+                    ComplementosHeight += tblCP20.TotalHeight
                     page.Add(tblCP20)
                 End If
             End If 'c.Complemento != null
@@ -289,6 +295,8 @@ Partial Public Class PDF33
             ' padding below that subtracts their height fields. They are added to the page only
             ' after the line items.
             TblTotals = GetPdfTotals(c)
+            TblFirmas = Nothing
+            TblPagare = Nothing
             If c IsNot Nothing Then
                 If c.Addenda IsNot Nothing Then
                     If c.Addenda.Firmas IsNot Nothing Then
@@ -319,14 +327,15 @@ Partial Public Class PDF33
                     avP -= TblHeaderHeight
                     avP -= TblClienteDIFHeight
                     avP -= TblEtiquetasPersonalizadasHeight
+                    avP -= RelacionadosHeight
                         avP -= TblTotalsHeight
                         avP -= TblFirmasHeight
                         avP -= TblPagareHeight
                         avP -= TblCBBHeight
                         avP -= TblConceptosHeight
-                        ' Each complement block above assigns ComplementosHeight instead of adding
-                        ' to it. So only the height of the last complement added is subtracted
-                        ' here, however many complements the document carries.
+                        ' Each complement block above adds its height to ComplementosHeight, so
+                        ' the combined height of every complement the document carries is
+                        ' subtracted here.
                         avP -= ComplementosHeight
                     ' When the fixed tables already fill the space, no padding rows are added and
                     ' the line items print as they are.
@@ -444,8 +453,8 @@ Partial Public Class PDF33
                 PDFLayout = New InfoFormatoPDF
             End If
             Me.FontName = [Enum].Parse(GetType(FuentePDFBasic), PDFLayout.NombreFuente)
-            ' The header is built before the addenda's language is read below, so it uses the Lang
-            ' the instance already holds.
+            ' The addenda's language, when present, is applied before the header is built.
+            If r IsNot Nothing AndAlso r.Addenda IsNot Nothing Then Lang = r.Addenda.IdiomaPDF
             page.Add(GetPdfHeader(r))
 
             If r IsNot Nothing Then
