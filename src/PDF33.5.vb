@@ -62,8 +62,8 @@ Partial Public Class PDF33
                                  PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, _
                                  1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0, 2, 2, _
                                  1))
+                RowNum += 2
             End If
-            RowNum += 2
             If CStr2(c.Complemento.ComercioExterior.MotivoTraslado, "") <> "" Then
                 .AddCell(TextCell(IIf(Lang = LangSel.SPA, "Motivo Traslado", "Reason for Transfer"), _
                                 NOHEADERSFORMAT, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, _
@@ -670,11 +670,11 @@ Partial Public Class PDF33
                                                        domi.CodigoPostal, munD, estadoD, paisD, ""))
                                     End With
                                 Next
-                                ' One cell holds all addresses of the recipient.
-                                .AddCell(TextCell(USAddress.ToString.Trim, NOHEADERSFORMAT, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _
-                                        cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0, 2, 2, 1))
                             End If
                         End If
+                        ' One cell holds all addresses of the recipient.
+                        .AddCell(TextCell(USAddress.ToString.Trim, NOHEADERSFORMAT, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _
+                                cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0.0, 2, 2, 1))
 
                     Next
 
