@@ -72,7 +72,7 @@ Partial Public Class PDF33
                         If nom.EmisorNomina1_2.EntidadSNCF IsNot Nothing Then
                             If CStr2(nom.EmisorNomina1_2.EntidadSNCF.OrigenRecurso, "") <> "" Then
                                 .AddCell(TextCell(IIf(Lang = LangSel.SPA, "EntidadSNCF - OrigenRecurso", "SNCF Entity - Resource Origin"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, LineBorders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                .AddCell(TextCell(nom.EmisorNomina1_2.EntidadSNCF.OrigenRecurso & " - " & DBCatalogos.GetOrigenRecurso(nom.EmisorNomina1_2.EntidadSNCF.OrigenRecurso).Descripcion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, LineBorders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                .AddCell(TextCell(nom.EmisorNomina1_2.EntidadSNCF.OrigenRecurso & " - " & If(DBCatalogos.GetOrigenRecurso(nom.EmisorNomina1_2.EntidadSNCF.OrigenRecurso) IsNot Nothing, DBCatalogos.GetOrigenRecurso(nom.EmisorNomina1_2.EntidadSNCF.OrigenRecurso).Descripcion, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, LineBorders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                             ' -1 marks an absent amount. Any other value, including 0, is printed.
                             If CDec2(nom.EmisorNomina1_2.EntidadSNCF.MontoRecursoPropio, 0) <> -1 Then
