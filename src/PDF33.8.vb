@@ -124,7 +124,7 @@ Partial Public Class PDF33
         Dim T3 As PdfPTable = Nothing
         ' The property table is built only when the list has at least one entry. An existing but
         ' empty list adds nothing to the master table.
-        If c.Complemento.NotariosPublicos.DescInmuebles IsNot Nothing Then
+        If c.Complemento.NotariosPublicos IsNot Nothing AndAlso c.Complemento.NotariosPublicos.DescInmuebles IsNot Nothing Then
             If c.Complemento.NotariosPublicos.DescInmuebles.DescripcionDeInmuebles.Count > 0 Then
                 T3 = NewPdfTable(572.0F, {72.0F, 500.0F}, 7, 0, False)
                 With T3
@@ -204,7 +204,7 @@ Partial Public Class PDF33
         End If
 
         Dim T4 As PdfPTable = Nothing
-        If c.Complemento.NotariosPublicos.DatosEnajenante IsNot Nothing Then
+        If c.Complemento.NotariosPublicos IsNot Nothing AndAlso c.Complemento.NotariosPublicos.DatosEnajenante IsNot Nothing Then
             ' Three columns: co-ownership value, the multi-party list, and the single-party data.
             ' The title, three labels and three values fill exactly one row each, and a missing
             ' list or single party writes " " to keep that width.
@@ -285,7 +285,7 @@ Partial Public Class PDF33
         Dim T5 As PdfPTable = Nothing
         ' The acquirer table mirrors the transferor table cell for cell. A layout change to one
         ' usually needs the same change in the other to keep both sections aligned.
-        If c.Complemento.NotariosPublicos.DatosAdquiriente IsNot Nothing Then
+        If c.Complemento.NotariosPublicos IsNot Nothing AndAlso c.Complemento.NotariosPublicos.DatosAdquiriente IsNot Nothing Then
             T5 = NewPdfTable(572.0F, {190.0F, 192.0F, 190.0F}, 7, 0, False)
             With T5
                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DATOS ADQUIRIENTE(S)", "ACQUIRER(S) DATA")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
