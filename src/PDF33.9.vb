@@ -198,7 +198,7 @@ Partial Public Class PDF33
                         MyTable.AddCell(TextCell(IIf(Me.Lang = LangSel.SPA, "Tipo Cad. Pago", "Type of Payment Chain"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, xConBorde, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                         ' The payment chain type prints as the code, " - ", then its catalog
                         ' description.
-                        MyTable.AddCell(TextCell(If(Utilities.CStr2(o.TipoCadPago, "") = "", Space(1), Utilities.CStr2(o.TipoCadPago, "") + " - " + DBCatalogos.GetTipoCadenaPago(Utilities.CStr2(o.TipoCadPago, "")).Descripcion), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, xConBorde, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                        MyTable.AddCell(TextCell(If(Utilities.CStr2(o.TipoCadPago, "") = "", Space(1), Utilities.CStr2(o.TipoCadPago, "") + " - " + If(DBCatalogos.GetTipoCadenaPago(Utilities.CStr2(o.TipoCadPago, "")) Is Nothing, "", DBCatalogos.GetTipoCadenaPago(Utilities.CStr2(o.TipoCadPago, "")).Descripcion)), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, xConBorde, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                         m += 2
                     End If
 
