@@ -323,7 +323,7 @@ Partial Public Class PDF33
         End If
 
         numetiquetas = 0
-        For Each etiquetaPers As CFDI3_3.EtiquetaPersonalizada In c.Addenda.EtiquetasPersonalizadas
+        For Each etiquetaPers As CFDI3_3.EtiquetaPersonalizada In etiquetasPersonalizadasDef
             If Not CStr2(etiquetaPers.Nombre, "").StartsWith(PREFIJO_ETIQUETA_ANTES_TOTALES) AndAlso Not CStr2(etiquetaPers.Nombre, "").StartsWith(PREFIJO_ETIQUETA_DESPUES_TOTALES) Then
                 etiquetasPersonalizadas.AddCell(TextCell(etiquetaPers.Nombre, 0, 6, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 etiquetasPersonalizadas.AddCell(TextCell(etiquetaPers.Valor, 0, 6, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
@@ -331,7 +331,7 @@ Partial Public Class PDF33
             End If
         Next
 
-        For i As Integer = 0 To numetiquetas Mod etiquetasPersonalizadas.NumberOfColumns
+        For i As Integer = 1 To (etiquetasPersonalizadas.NumberOfColumns - numetiquetas Mod etiquetasPersonalizadas.NumberOfColumns) Mod etiquetasPersonalizadas.NumberOfColumns
             etiquetasPersonalizadas.AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
         Next
 
