@@ -72,7 +72,9 @@ Partial Public Class PDF40
 
                         If CStr2(noml.EmisorNomina1_2.EntidadSNCF.OrigenRecurso, "") <> "" Then
                             .AddCell(TextCell(IIf(Lang = LangSel.SPA, "EntidadSNCF - OrigenRecurso", "SNCF Entity - Resource Origin"), NOALIGN, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, tblBorders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                            .AddCell(TextCell(noml.EmisorNomina1_2.EntidadSNCF.OrigenRecurso & " - " & DBCatalogos.GetOrigenRecurso(noml.EmisorNomina1_2.EntidadSNCF.OrigenRecurso).Descripcion, NOALIGN, 7, NOFORMAT, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, tblBorders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                            Dim itemOR = DBCatalogos.GetOrigenRecurso(noml.EmisorNomina1_2.EntidadSNCF.OrigenRecurso)
+                            Dim orr As String = If(itemOR IsNot Nothing, itemOR.Descripcion, "")
+                            .AddCell(TextCell(noml.EmisorNomina1_2.EntidadSNCF.OrigenRecurso & " - " & orr, NOALIGN, 7, NOFORMAT, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, tblBorders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                         End If
 
                         ' A value of -1 is treated as "not supplied", here and for the wage and
