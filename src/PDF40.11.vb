@@ -106,7 +106,6 @@ Partial Public Class PDF40
                 End With
                 t1.AddCell(d)
             End If
-        End If
 
         'Inicio Seccion descInmueble
         If c.Complemento.NotariosPublicos.DescInmuebles IsNot Nothing Then
@@ -281,6 +280,7 @@ Partial Public Class PDF40
                 End If
             End With
             t1.AddCell(d)
+        End If
         End If
         ' Sections whose data is absent leave no empty rows. The outer table only ever holds the
         ' sub-tables that were actually built.
