@@ -236,6 +236,8 @@ Partial Public Class PDF40
                     Next
                     TDP20.AddCell(TP20)
                     t1 = Nothing
+                    Dim UseCurSymP As Boolean = UseCurrencySymbol
+                    Dim CurSymP As String = CurrencySymbol
 
                     'PagosPagoDoctoRelacionado20
                     If p.DoctoRelacionado IsNot Nothing Then
@@ -454,6 +456,8 @@ Partial Public Class PDF40
                     ' This block follows the related documents of the same payment. Only the first
                     ' entry, ImpuestosP(0), is printed; any further entries are not shown.
                     If p.ImpuestosP IsNot Nothing AndAlso p.ImpuestosP.Count > 0 Then 'SubTabla Impuestos P pagos 2.0
+                        UseCurrencySymbol = UseCurSymP
+                        CurrencySymbol = CurSymP
                         ' Same 284 + 4 + 284 split as the document taxes.
                         Dim ImpPDR = NewPdfTable(572, {284, 4, 284}, 7.0, 0.0)
                         With ImpPDR
@@ -470,9 +474,8 @@ Partial Public Class PDF40
                                         Dim imp = GetV4_c_Impuesto(rp.ImpuestoP)
                                         Dim imps As String = If(imp IsNot Nothing, imp.Descripcion, "")
                                         .AddCell(TextCell(rp.ImpuestoP & " - " & imps, 0, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0, 0.0, 2.0, 2.0))
-                                        ' No symbol is chosen for this block. Amounts use whatever
-                                        ' the last related document of this payment set, or the
-                                        ' payment's own symbol when it has no related documents.
+                                        ' Amounts in this block use the payment's own symbol,
+                                        ' which is set again before the block is built.
                                         .AddCell(TextCell(Dec2Str(rp.ImporteP, DecimalDigits, CurrencySymbol), 2, 7.0F, 0, PDFLayout.Conceptos.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0, 0.0, 2.0, 2.0))
                                     Next
                                 End If
