@@ -115,13 +115,14 @@ Partial Public Class PDF40
                     TConceptos.AddCell(TextCell(Dec2Str(Concepto.importe, DecimalDigits, CurrencySymbol), Align:=Element.ALIGN_CENTER, Color:=PDFLayout.ComplementosEtiquetas.ColorNormal, BackColor:=PDFLayout.ComplementosEtiquetas.ColorFondo, Bold:=0, FontSize:=7, colspan:=1, PaddingTop:=2, Padding:=2, Border:=Bordes, BorderColor:=PDFLayout.ComplementosEtiquetas.ColorBorde))
 
                     ' Desglose
+                    Dim s As New StringBuilder
                     If Concepto.Determinados IsNot Nothing Then
-                        ' The Determinados cell is added only when the list exists and has items.
+                        ' The Determinados text is written only when the list exists and has items.
                         If Concepto.Determinados.Count > 0 Then
-                            Dim s As New StringBuilder
                             ' Every tax entry is written into the same StringBuilder, so all of a
                             ' concept's taxes end up in one cell rather than one row each.
                             For Each Determinado As ConsumoDeCombustiblesConceptoConsumoDeCombustiblesDeterminado In Concepto.Determinados
+                                If s.Length > 0 Then s.AppendLine()
                                 s.Append(IIf(Lang = LangSel.SPA, "Detalles:", "Details:"))
                                 ' AppendLine before each field puts impuesto, tasaOCuota and
                                 ' importe on separate indented lines under the "Details:" heading.
@@ -131,12 +132,12 @@ Partial Public Class PDF40
                                 ' the concept amounts, so the figures line up in format.
                                 s.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Importe = ", "Amount = ")).Append(Dec2Str(Determinado.importe, DecimalDigits, CurrencySymbol))
                             Next
-
-                            ' Left-aligned, unlike the centred concept cells, so the indented
-                            ' multi-line text stays readable.
-                            TConceptos.AddCell(TextCell(s.ToString, Align:=Element.ALIGN_LEFT, Color:=PDFLayout.ComplementosEtiquetas.ColorNormal, BackColor:=PDFLayout.ComplementosEtiquetas.ColorFondo, Bold:=0, FontSize:=7, colspan:=1, PaddingTop:=2, Padding:=2, Border:=Bordes, BorderColor:=PDFLayout.ComplementosEtiquetas.ColorBorde))
                         End If
                     End If
+
+                    ' Left-aligned, unlike the centred concept cells, so the indented
+                    ' multi-line text stays readable.
+                    TConceptos.AddCell(TextCell(s.ToString, Align:=Element.ALIGN_LEFT, Color:=PDFLayout.ComplementosEtiquetas.ColorNormal, BackColor:=PDFLayout.ComplementosEtiquetas.ColorFondo, Bold:=0, FontSize:=7, colspan:=1, PaddingTop:=2, Padding:=2, Border:=Bordes, BorderColor:=PDFLayout.ComplementosEtiquetas.ColorBorde))
 
                 Next
             End If
