@@ -154,6 +154,9 @@ Partial Public Class PDF40
                                 .AddCell(TextCell(sbtasas.ToString, 0, iFONTSIZE + 1, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, wlBorderAll, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
 
+                            Else
+                                ' An empty transfer list is treated like a missing one, so the row keeps four cells.
+                                .AddCell(TextCell(Dec2Str(vue.Importe, DecimalDigits, CurrencySymbol, False), 1, iFONTSIZE + 1, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, wlBorderAll, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                         Else
                             ' With no transfer list, the concept amount fills the fourth column so
