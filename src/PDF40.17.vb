@@ -35,8 +35,8 @@ Partial Public Class PDF40
             .AddCell(TextCell(IIf(Lang = LangSel.SPA, "Inmueble", "Property"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, Borders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
             .AddCell(TextCell(c.Complemento.parcialesconstruccion.NumPerLicoAut, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, Borders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-            ' The address cell is only added when Inmueble is set. No placeholder is added when it
-            ' is missing.
+            ' The address cell is only filled when Inmueble is set. A blank placeholder is added when
+            ' it is missing.
             If Not c.Complemento.parcialesconstruccion.Inmueble Is Nothing Then
                 Dim sb1 As StringBuilder = New StringBuilder()
                 With sb1
@@ -79,6 +79,8 @@ Partial Public Class PDF40
                 ' Trim strips the leading line break and any outer spaces. Commas added between
                 ' parts are kept, so a missing street leaves the text starting with ", ".
                 .AddCell(TextCell(sb1.ToString().Trim(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, Borders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+            Else
+                .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, Borders, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
             End If
         End With
 #End Region
