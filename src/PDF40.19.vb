@@ -263,15 +263,15 @@ Partial Public Class PDF40
                 If CStr2(c.Complemento.Detallista.seller.gln, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.seller.gln, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 ' The type is tested through CStr2 and printed through ToString(), so the cell
                 ' shows its text form.
-                If CStr2(c.Complemento.Detallista.seller.alternatePartyIdentification.type, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.seller.alternatePartyIdentification.type.ToString(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                If CStr2(c.Complemento.Detallista.seller.alternatePartyIdentification.Value, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.seller.alternatePartyIdentification.Value.ToString(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                If c.Complemento.Detallista.seller.alternatePartyIdentification IsNot Nothing AndAlso CStr2(c.Complemento.Detallista.seller.alternatePartyIdentification.type, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.seller.alternatePartyIdentification.type.ToString(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                If c.Complemento.Detallista.seller.alternatePartyIdentification IsNot Nothing AndAlso CStr2(c.Complemento.Detallista.seller.alternatePartyIdentification.Value, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.seller.alternatePartyIdentification.Value.ToString(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
             End With
 
             principalTable.AddCell(sellerTable)
         End If
 
         ' ENTREGA DE MERCANCÍA
-        If c.Complemento.Detallista.buyer IsNot Nothing Then
+        If c.Complemento.Detallista.shipTo IsNot Nothing Then
             ' Five columns of 100, 100, 200, 120 and 52, matching GLN, name, street, city and ZIP
             ' code. 100 + 100 + 200 + 120 + 52 = 572.
             Dim shipToTable As PdfPTable = NewPdfTable(572, New Single() {100, 100, 200, 120, 52}, 7, 0, False)
@@ -298,7 +298,7 @@ Partial Public Class PDF40
                     If rowNum > 0 Then
                         .AddCell(TextCell(If(Lang = LangSel.SPA, "ENTREGA DE MERCANCÍA", "SHIP TO"), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
                     Else
-                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
                     End If
 
                     ' The labels and values are added together only when nameAndAddress exists.
@@ -376,6 +376,9 @@ Partial Public Class PDF40
                 If Nm1.alternatePartyIdentification IsNot Nothing Then
                     If CStr2(Nm1.alternatePartyIdentification.type, "") <> "" Then .AddCell(TextCell(Nm1.alternatePartyIdentification.type.ToString(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     If CStr2(Nm1.alternatePartyIdentification.Value, "") <> "" Then .AddCell(TextCell(Nm1.alternatePartyIdentification.Value, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                Else
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
                 ' The four address cells are read only when nameAndAddress exists. Each empty
                 ' field prints as a blank so name, street, city and ZIP stay in their columns.
@@ -384,6 +387,11 @@ Partial Public Class PDF40
                     If CStr2(c.Complemento.Detallista.InvoiceCreator.nameAndAddress.streetAddressOne, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.InvoiceCreator.nameAndAddress.streetAddressOne, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     If CStr2(c.Complemento.Detallista.InvoiceCreator.nameAndAddress.city, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.InvoiceCreator.nameAndAddress.city, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     If CStr2(c.Complemento.Detallista.InvoiceCreator.nameAndAddress.postalCode, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.InvoiceCreator.nameAndAddress.postalCode, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                Else
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
             End With
 
@@ -425,6 +433,8 @@ Partial Public Class PDF40
                                 Next
                                 Dim celMarket = New PdfPCell(market)
                                 .AddCell(TextCell(sBuilder.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                            Else
+                                .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                         Else
                             .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
@@ -470,7 +480,7 @@ Partial Public Class PDF40
                 If c.Complemento.Detallista.paymentTerms.netPayment IsNot Nothing Then
                     ' timePeriodDue provides both the number of periods and the time period unit,
                     ' so the two columns depend on it together.
-                    If c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod.timePeriodDue IsNot Nothing Then
+                    If c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod IsNot Nothing AndAlso c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod.timePeriodDue IsNot Nothing Then
                         ' The period count is printed as the stored text, not as a formatted
                         ' number.
                         If CStr2(c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod.timePeriodDue.value, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.paymentTerms.netPayment.paymentTimePeriod.timePeriodDue.value, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
@@ -484,6 +494,10 @@ Partial Public Class PDF40
                     ' netPaymentTermsType is printed whether or not timePeriodDue exists. It
                     ' always lands in the third column.
                     If CStr2(c.Complemento.Detallista.paymentTerms.netPayment.netPaymentTermsType, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.paymentTerms.netPayment.netPaymentTermsType, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                Else
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
 
                 If c.Complemento.Detallista.paymentTerms.discountPayment IsNot Nothing Then
@@ -491,6 +505,9 @@ Partial Public Class PDF40
                     ' percentages below, which go through Dec2Str.
                     If CStr2(c.Complemento.Detallista.paymentTerms.discountPayment.percentage, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.paymentTerms.discountPayment.percentage, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     If CStr2(c.Complemento.Detallista.paymentTerms.discountPayment.discountType, "") <> "" Then .AddCell(TextCell(c.Complemento.Detallista.paymentTerms.discountPayment.discountType.ToString(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                Else
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
 
                 ' The event and relation time come straight from paymentTerms and fill the last
@@ -737,6 +754,7 @@ Partial Public Class PDF40
                                 If CStr2(line.AdditionalInformation.referenceIdentification.Value, "") <> "" Then .AddCell(TextCell(line.AdditionalInformation.referenceIdentification.Value, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             Else
                                 .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                         End With
 
@@ -918,7 +936,12 @@ Partial Public Class PDF40
                                             ' amountPerUnit is printed as the stored text, not
                                             ' through Dec2Str with the currency symbol.
                                             If CStr2(ac.monetaryAmountOrPercentage.ratePerUnit.amountPerUnit, "") <> "" Then .AddCell(TextCell(ac.monetaryAmountOrPercentage.ratePerUnit.amountPerUnit, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                        Else
+                                            .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         End If
+                                    Else
+                                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                     End If
 
                                     If CStr2(ac.allowanceChargeType, "") <> "" Then .AddCell(TextCell(ac.allowanceChargeType.ToString(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
@@ -961,6 +984,9 @@ Partial Public Class PDF40
                                         ' so it shows neither DecimalDigits formatting nor the
                                         ' currency symbol that other amounts get.
                                         If CStr2(itm.tradeItemTaxAmount.taxAmount, "") <> "" Then .AddCell(TextCell(CStr(itm.tradeItemTaxAmount.taxAmount), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1)) Else .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                    Else
+                                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, cellBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                     End If
 
                                     ' The tax category is the last of the five cells in the row.
