@@ -43,12 +43,11 @@ Partial Public Class PDF40
                 f = FontFactory.GetFont(Utilities.PdfPath & "rockwell.ttf", fontSize, fontStyle, GetColor(foreColor))
             Case FuentePDFBasic.ARIAL_ESPECIAL
                 ' Identity-H with embedding lets this font print characters outside the
-                ' single-byte encodings. It reads the system Arial and uses size 7 whatever
-                ' fontSize is.
+                ' single-byte encodings. It reads the system Arial.
                 Dim bf As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.CreateFont("c:\windows\fonts\arial.ttf", "Identity-H", True)
-                f = New iTextSharp.text.Font(bf, 7, fontStyle)
-                ' Black and white are never applied here, so the font keeps its own colour.
-                If foreColor <> BLACK AndAlso foreColor <> WHITE Then
+                f = New iTextSharp.text.Font(bf, fontSize, fontStyle)
+                ' Black is never applied here, so the font keeps its own colour.
+                If foreColor <> BLACK Then
                     ' A bare six-digit hex value gets a leading "#" so FromHtml reads it as hex.
                     If foreColor.Length = 6 AndAlso Utilities.Left2(foreColor, 1) <> "#" Then foreColor = "#" & foreColor
                     f.SetColor(System.Drawing.ColorTranslator.FromHtml(foreColor).R, System.Drawing.ColorTranslator.FromHtml(foreColor).G, System.Drawing.ColorTranslator.FromHtml(foreColor).B)
@@ -70,7 +69,7 @@ Partial Public Class PDF40
             .BorderWidth = borderWidth
             .BorderColor = GetColor(borderColor)
             .HorizontalAlignment = horizontalAlignment
-            .VerticalAlignment = Element.ALIGN_CENTER
+            .VerticalAlignment = Element.ALIGN_MIDDLE
             .PaddingLeft = paddingLeft
             .PaddingTop = paddingTop
             .PaddingRight = paddingRight
