@@ -164,7 +164,7 @@ Partial Public Class PDF40
                         If CStr2(v.NumFolAvisoint, "") <> "" Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "No. Fol. Aviso. Int. - ", "Fol. Notice. Int. - ")).Append(v.NumFolAvisoint)
                         If CStr2(v.NumPedIm, "") <> "" Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "No. PedIm - ", "No. PedIm - ")).Append(v.NumPedIm)
                         If CStr2(v.Aduana, "") <> "" Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "Aduana - ", "Customs - ")).Append(v.Aduana)
-                        If CStr2(v.FechaRegulVeh, "") <> "" Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "Fecha Regul. Veh. - ", "Date Regul. Veh. - ")).Append(v.FechaRegulVeh.ToString("yyyy-MM-dd"))
+                        If CDate2(v.FechaRegulVeh) <> System.DateTime.MinValue Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "Fecha Regul. Veh. - ", "Date Regul. Veh. - ")).Append(v.FechaRegulVeh.ToString("yyyy-MM-dd"))
                         If CStr2(v.Foliofiscal, "") <> "" Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "Folio Fiscal - ", "Folio Fiscal - ")).Append(v.Foliofiscal)
                     End With
                     .AddCell(TextCell(d.ToString.Trim, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, allb, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
