@@ -439,6 +439,9 @@ Partial Public Class PDF40
                                                             Next
                                                             .AddCell(TextCell(GastosHidrocarburosroaSubActividadesRelacionadasTareas.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
                                                               PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                                        Else
+                                                            .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                                PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                         End If
                                                     Else
                                                         ' When Tareas is Nothing, one blank cell stands in
@@ -532,6 +535,9 @@ Partial Public Class PDF40
                                                             Next
                                                             .AddCell(TextCell(GastosHidrocarburoseroYacimientosRelacionadosPozos.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
                                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                                        Else
+                                                            .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                            PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                         End If
                                                     Else
                                                         ' When Pozos is Nothing, a blank cell fills the
