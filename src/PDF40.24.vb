@@ -150,6 +150,12 @@ Partial Public Class PDF40
 
                 .EndText()
 
+                If WaterMarkText <> "" Then
+                    Dim gFull As New PdfGState()
+                    gFull.FillOpacity = 1.0F
+                    .SetGState(gFull)
+                End If
+
                 ' The template sits at footerX, exactly where the right-aligned "Page N of " text
                 ' ends, so the total reads as its continuation.
                 .AddTemplate(_template, footerX, footerY)
