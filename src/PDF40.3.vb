@@ -294,10 +294,10 @@ Partial Public Class PDF40
             End If
         Next
 
-        ' countEP only grows by 2, so countEP Mod 4 is 0 or 2 and this loop adds one or three
-        ' blank cells. For example, three labels give 6 Mod 4 = 2, so i runs from 0 to 2 and three
+        ' countEP only grows by 2, so countEP Mod 4 is 0 or 2 and this loop adds zero or two
+        ' blank cells. For example, three labels give 6 Mod 4 = 2, so i runs from 1 to 2 and two
         ' blanks are added.
-        For i As Integer = 0 To (countEP Mod tbl4.NumberOfColumns)
+        For i As Integer = 1 To (countEP Mod tbl4.NumberOfColumns)
             tbl4.AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, ComplementosEtiquetasTitulosAllBorder, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
         Next
 
