@@ -118,7 +118,8 @@ Partial Public Class PDF40
                         sb.AppendLine().Append(IIf(Lang = LangSel.SPA, "Partes:", "Parts:"))
                         For Each P In c.Conceptos(j).Partes
                             sb.AppendLine().Append("    " & IIf(Lang = LangSel.SPA, "Parte: ", "Part ")).Append(P.Descripcion)
-                            sb.AppendLine().Append("        " & IIf(Lang = LangSel.SPA, "Clave Prod. Serv.", "Product Service Key") & " - ").Append(P.ClaveProdServ).Append(" ").Append(CFDI4_0.Catalogos40.GetV4_c_ClaveProdServ(P.ClaveProdServ).Descripcion)
+                            Dim prodParte As CFDI4_0.Catalogos40.V4_c_ClaveProdServ = CFDI4_0.Catalogos40.GetV4_c_ClaveProdServ(P.ClaveProdServ)
+                            sb.AppendLine().Append("        " & IIf(Lang = LangSel.SPA, "Clave Prod. Serv.", "Product Service Key") & " - ").Append(P.ClaveProdServ).Append(" ").Append(If(prodParte Is Nothing, "", prodParte.Descripcion))
                             If CStr2(P.NoIdentificacion, "") <> "" Then sb.AppendLine().Append("        " & IIf(Lang = LangSel.SPA, "No. Identificación", "Identification Number") & " - ").Append(P.NoIdentificacion)
                             If CStr2(P.Unidad, "") <> "" Then sb.AppendLine().Append("        " & IIf(Lang = LangSel.SPA, "Unidad", "Unit") & " - ").Append(P.Unidad)
                             sb.AppendLine().Append("        " & IIf(Lang = LangSel.SPA, "Cantidad", "Quantity") & " - ").Append(Dec2Str(P.Cantidad, DecimalDigits, , False))
