@@ -132,7 +132,7 @@ Partial Public Class PDF40
                                   PDFLayout.Conceptos.ColorNormal, WHITE, 0, 1, GRAY, 2, 0, 2, 2, 1))
             End If
 
-            If Not String.IsNullOrEmpty(c.Moneda) Then
+            If Not String.IsNullOrEmpty(c.Version) Then
                 .AddCell(TextCell(IIf(Lang = LangSel.SPA, "VERSION", "VERSION"), 0, 7, 1,
                                   PDFLayout.Conceptos.ColorNegrita, WHITE, 0, 1, GRAY, 2, 0, 2, 2, 1))
                 .AddCell(TextCell(c.Version, 0, 7, 0,
