@@ -158,6 +158,7 @@ Partial Public Class PDF40
             ' The bitmap is converted to a byte array because iTextSharp builds its image from
             ' bytes, not from a System.Drawing.Image.
             Dim bytcbb() As Byte = CType(conv.ConvertTo(bcbb, GetType(Byte())), Byte())
+            bcbb.Dispose()
             Dim qrcbb As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(bytcbb)            '//convertir el elemento image a PDF
             ' 100 points fits the 120-point QR column after its 20 points of side padding.
             qrcbb.ScaleToFit(100, 100)
@@ -278,6 +279,7 @@ Partial Public Class PDF40
                 TblCFDIRelacionados = GetPdfCFDIRelacionados(c)
                 ' Related documents are added only when the builder returns a table.
                 If TblCFDIRelacionados IsNot Nothing Then
+                    sizeLegendas += TblCFDIRelacionados.TotalHeight
                     doc.Add(TblCFDIRelacionados)
                 End If
             End If
@@ -286,9 +288,13 @@ Partial Public Class PDF40
             If c.InformacionGlobal IsNot Nothing Then
                 TblInformacionGlobal = GetPdfInformacionGlobal(c)
                 If TblInformacionGlobal IsNot Nothing Then
+                    sizeLegendas += TblInformacionGlobal.TotalHeight
                     doc.Add(TblInformacionGlobal)
                 End If
             End If
+            ' Both builders above also leave their height in TblEtiquetasPersonalizadasHeight, which
+            ' the budget below keeps for the custom labels; sizeLegendas already counts them.
+            TblEtiquetasPersonalizadasHeight = 0
 
             If c IsNot Nothing Then
                 If c.Addenda IsNot Nothing Then
@@ -308,9 +314,9 @@ Partial Public Class PDF40
                 If c.Complemento.Aerolineas IsNot Nothing Then
 
                     Dim divAerolineas As PdfPTable = GetPdfAerolineas(c)
-                    ' sizeLegendas is overwritten by each complement. Only the height of the last
-                    ' complement added here enters the filler calculation.
-                    sizeLegendas = divAerolineas.TotalHeight
+                    ' sizeLegendas accumulates the heights of the related CFDIs, global information
+                    ' and every complement added here for the filler calculation.
+                    sizeLegendas += divAerolineas.TotalHeight
                     doc.Add(divAerolineas)
 
                 End If
@@ -318,7 +324,7 @@ Partial Public Class PDF40
                 If c.Complemento.CertificadoDestruccion IsNot Nothing Then
 
                     Dim divCertificadoDestruccion As PdfPTable = GetPdfCertificadoDestruccion(c)
-                    sizeLegendas = divCertificadoDestruccion.TotalHeight
+                    sizeLegendas += divCertificadoDestruccion.TotalHeight
                     doc.Add(divCertificadoDestruccion)
 
                 End If
@@ -326,7 +332,7 @@ Partial Public Class PDF40
                 If c.Complemento.ComercioExterior IsNot Nothing Then
 
                     Dim divComercioExterior As PdfPTable = GetPdfComercioExterior(c)
-                    sizeLegendas = divComercioExterior.TotalHeight
+                    sizeLegendas += divComercioExterior.TotalHeight
                     doc.Add(divComercioExterior)
 
                 End If
@@ -334,7 +340,7 @@ Partial Public Class PDF40
                 If c.Complemento.ConsumoDeCombustibles11 IsNot Nothing Then
 
                     Dim divconsumo11 As PdfPTable = GetPdfConsumoDeCombustibles11(c)
-                    sizeLegendas = divconsumo11.TotalHeight
+                    sizeLegendas += divconsumo11.TotalHeight
                     doc.Add(divconsumo11)
 
                 End If
@@ -342,7 +348,7 @@ Partial Public Class PDF40
                 If c.Complemento.Detallista IsNot Nothing Then
 
                     Dim divdetallista As PdfPTable = GetPdfDetallista(c)
-                    sizeLegendas = divdetallista.TotalHeight
+                    sizeLegendas += divdetallista.TotalHeight
                     doc.Add(divdetallista)
 
                 End If
@@ -350,7 +356,7 @@ Partial Public Class PDF40
                 If c.Complemento.Divisas IsNot Nothing Then
 
                     Dim divdivisas As PdfPTable = GetPdfDivisas(c)
-                    sizeLegendas = divdivisas.TotalHeight
+                    sizeLegendas += divdivisas.TotalHeight
                     doc.Add(divdivisas)
 
                 End If
@@ -358,7 +364,7 @@ Partial Public Class PDF40
                 If c.Complemento.Donatarias IsNot Nothing Then
 
                     Dim divDonatarias As PdfPTable = GetPdfDonatarias(c)
-                    sizeLegendas = divDonatarias.TotalHeight
+                    sizeLegendas += divDonatarias.TotalHeight
                     doc.Add(divDonatarias)
 
                 End If
@@ -367,7 +373,7 @@ Partial Public Class PDF40
                 If c.Complemento.EstadoDeCuentaCombustible12 IsNot Nothing Then
 
                     Dim divestadodecuentacombustible12 As PdfPTable = GetPdfEstadoDeCuentaCombustible12(c)
-                    sizeLegendas = divestadodecuentacombustible12.TotalHeight
+                    sizeLegendas += divestadodecuentacombustible12.TotalHeight
                     doc.Add(divestadodecuentacombustible12)
 
                 End If
@@ -375,7 +381,7 @@ Partial Public Class PDF40
                 If c.Complemento.ImpuestosLocales IsNot Nothing Then
 
                     Dim divimpuestoslocales As PdfPTable = GetPdfImpLocal(c)
-                    sizeLegendas = divimpuestoslocales.TotalHeight
+                    sizeLegendas += divimpuestoslocales.TotalHeight
                     doc.Add(divimpuestoslocales)
 
                 End If
@@ -383,7 +389,7 @@ Partial Public Class PDF40
                 If c.Complemento.INE IsNot Nothing Then
 
                     Dim ventana As PdfPTable = GetPdfINE(c)
-                    sizeLegendas = ventana.TotalHeight
+                    sizeLegendas += ventana.TotalHeight
                     doc.Add(ventana)
 
                 End If
@@ -391,7 +397,7 @@ Partial Public Class PDF40
                 If c.Complemento.LeyendasFiscales IsNot Nothing Then
 
                     Dim legF As PdfPTable = GetPdfLeyendasFiscales(c)
-                    sizeLegendas = legF.TotalHeight
+                    sizeLegendas += legF.TotalHeight
                     doc.Add(legF)
 
                 End If
@@ -400,7 +406,7 @@ Partial Public Class PDF40
                     ' An empty payroll list adds no section.
                     If c.Complemento.Nomina.Count > 0 Then
                         Dim divnomina As PdfPTable = GetPdfNomina(c)
-                        sizeLegendas = divnomina.TotalHeight
+                        sizeLegendas += divnomina.TotalHeight
                         doc.Add(divnomina)
                     End If
                 End If
@@ -408,7 +414,7 @@ Partial Public Class PDF40
                 If c.Complemento.NotariosPublicos IsNot Nothing Then
 
                     Dim divnotariospublicos As PdfPTable = GetPdfNotariosPublicos(c)
-                    sizeLegendas = divnotariospublicos.TotalHeight
+                    sizeLegendas += divnotariospublicos.TotalHeight
                     doc.Add(divnotariospublicos)
 
                 End If
@@ -416,7 +422,7 @@ Partial Public Class PDF40
                 If c.Complemento.ObrasArteAntiguedades IsNot Nothing Then
 
                     Dim divobrasarteantiguedades As PdfPTable = GetPdfObrasArteAntiguedades(c)
-                    sizeLegendas = divobrasarteantiguedades.TotalHeight
+                    sizeLegendas += divobrasarteantiguedades.TotalHeight
                     doc.Add(divobrasarteantiguedades)
 
                 End If
@@ -424,7 +430,7 @@ Partial Public Class PDF40
                 If c.Complemento.Pagos IsNot Nothing Then
 
                     Dim divt As PdfPTable = GetPdfPagos(c)
-                    sizeLegendas = divt.TotalHeight
+                    sizeLegendas += divt.TotalHeight
                     doc.Add(divt)
 
                 End If
@@ -432,7 +438,7 @@ Partial Public Class PDF40
                 If c.Complemento.PagoEnEspecie IsNot Nothing Then
 
                     Dim divPagoEnEspecie As PdfPTable = GetPdfPagoEnEspecie(c)
-                    sizeLegendas = divPagoEnEspecie.TotalHeight
+                    sizeLegendas += divPagoEnEspecie.TotalHeight
                     doc.Add(divPagoEnEspecie)
 
                 End If
@@ -440,7 +446,7 @@ Partial Public Class PDF40
                 If c.Complemento.parcialesconstruccion IsNot Nothing Then
 
                     Dim divparcialesconstruccion As PdfPTable = GetPdfParcialesConstruccion(c)
-                    sizeLegendas = divparcialesconstruccion.TotalHeight
+                    sizeLegendas += divparcialesconstruccion.TotalHeight
                     doc.Add(divparcialesconstruccion)
 
                 End If
@@ -448,7 +454,7 @@ Partial Public Class PDF40
                 If c.Complemento.PFintegranteCoordinado IsNot Nothing Then
 
                     Dim divPFintegranteCoordinado As PdfPTable = GetPdfPFIC(c)
-                    sizeLegendas = divPFintegranteCoordinado.TotalHeight
+                    sizeLegendas += divPFintegranteCoordinado.TotalHeight
                     doc.Add(divPFintegranteCoordinado)
 
                 End If
@@ -456,7 +462,7 @@ Partial Public Class PDF40
                 If c.Complemento.TuristaPasajeroExtranjero IsNot Nothing Then
 
                     Dim divTuristaPasajeroExtranjero As PdfPTable = GetPdfTuristaPasajeroExtranjero(c)
-                    sizeLegendas = divTuristaPasajeroExtranjero.TotalHeight
+                    sizeLegendas += divTuristaPasajeroExtranjero.TotalHeight
                     doc.Add(divTuristaPasajeroExtranjero)
 
                 End If
@@ -464,7 +470,7 @@ Partial Public Class PDF40
                 If c.Complemento.ValesDeDespensa IsNot Nothing Then
 
                     Dim divvalesdedespensa As PdfPTable = GetPdfValesDeDespensa(c)
-                    sizeLegendas = divvalesdedespensa.TotalHeight
+                    sizeLegendas += divvalesdedespensa.TotalHeight
                     doc.Add(divvalesdedespensa)
 
                 End If
@@ -472,7 +478,7 @@ Partial Public Class PDF40
                 If c.Complemento.VehiculoUsado IsNot Nothing Then
 
                     Dim divvehiculousado As PdfPTable = GetPdfVehiculoUsado(c)
-                    sizeLegendas = divvehiculousado.TotalHeight
+                    sizeLegendas += divvehiculousado.TotalHeight
                     doc.Add(divvehiculousado)
 
                 End If
@@ -480,7 +486,7 @@ Partial Public Class PDF40
                 If c.Complemento.RenovacionYSustitucionVehiculos IsNot Nothing Then
 
                     Dim divrenovacionysustitucionvehiculos As PdfPTable = GetPdfRenovacionYSustitucionVehiculos(c)
-                    sizeLegendas = divrenovacionysustitucionvehiculos.TotalHeight
+                    sizeLegendas += divrenovacionysustitucionvehiculos.TotalHeight
                     doc.Add(divrenovacionysustitucionvehiculos)
 
                 End If
@@ -489,21 +495,21 @@ Partial Public Class PDF40
                 If c.Complemento.IngresosHidrocarburos IsNot Nothing Then
 
                     Dim div As PdfPTable = GetPdfIngresosHidrocarburos(c)
-                    sizeLegendas = div.TotalHeight
+                    sizeLegendas += div.TotalHeight
                     doc.Add(div)
                 End If
 
                 If c.Complemento.GastosHidrocarburos IsNot Nothing Then
 
                     Dim div As PdfPTable = GetPdfGastosHidrocarburos(c)
-                    sizeLegendas = div.TotalHeight
+                    sizeLegendas += div.TotalHeight
                     doc.Add(div)
                 End If
 
                 If c.Complemento.CartaPorte20 IsNot Nothing Then
 
                     Dim Carta As PdfPTable = GetPdfcartaPorte20(c)
-                    sizeLegendas = Carta.TotalHeight
+                    sizeLegendas += Carta.TotalHeight
                     doc.Add(Carta)
                 End If
             End If
