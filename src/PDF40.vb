@@ -294,11 +294,11 @@ Partial Public Class PDF40
     Private Sub AddEmptyConcepto(ByRef pdfTable As PdfPTable, ByVal border As Integer)
 
         ' Five blank cells fill exactly one row only when the table has five columns.
-        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, NOBORDERS, 1, GRAY, 2, 0, 2, 2, 1))
-        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, NOBORDERS, 1, GRAY, 2, 0, 2, 2, 1))
-        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, NOBORDERS, 1, GRAY, 2, 0, 2, 2, 1))
-        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, NOBORDERS, 1, GRAY, 2, 0, 2, 2, 1))
-        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, NOBORDERS, 1, GRAY, 2, 0, 2, 2, 1))
+        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, border, 1, GRAY, 2, 0, 2, 2, 1))
+        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, border, 1, GRAY, 2, 0, 2, 2, 1))
+        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, border, 1, GRAY, 2, 0, 2, 2, 1))
+        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, border, 1, GRAY, 2, 0, 2, 2, 1))
+        pdfTable.AddCell(TextCell(" ", REGULAR, 7, LEFT, BLACK, PDFLayout.Conceptos.ColorFondo, border, 1, GRAY, 2, 0, 2, 2, 1))
 
     End Sub
 
