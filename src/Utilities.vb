@@ -93,14 +93,14 @@ Public Class Utilities
     Public Const RFC_PUBLICO_EN_GENERAL As String = "XAXX010101000"
 
     'REGEX
-    Public Const REGEX_ANTIGUEDAD As String = "^P(([1-9][0-9]{0,3})|0)W|P([1-9][0-9]?Y)?(([1-9]|1[012])M)?(0|[1-9]|[12][0-9]|3[01])D$"
+    Public Const REGEX_ANTIGUEDAD As String = "^(?:P(([1-9][0-9]{0,3})|0)W|P([1-9][0-9]?Y)?(([1-9]|1[012])M)?(0|[1-9]|[12][0-9]|3[01])D)$"
     Public Const REGEX_DATE_FULL As String = "^[0-9]{4}-(0[1-9]|1[0-2])-(0[1-9]|[12][0-9]|3[01])T(([01][0-9]|2[0-3]):[0-5][0-9]:[0-5][0-9])$"
     Public Const REGEX_DATE_SHORT As String = "^[0-9]{4}-(0[1-9]|1[0-2])-(0[1-9]|[12][0-9]|3[01])$"
     Public Const REGEX_CONFIRMACION As String = "^[0-9a-zA-Z]{5}$"
     Public Const REGEX_CURP As String = "^[A-Z][AEIOUX][A-Z]{2}[0-9]{2}(0[1-9]|1[012])(0[1-9]|[12][0-9]|3[01])[MH]([ABCMTZ]S|[BCJMOT]C|[CNPST]L|[GNQ]T|[GQS]R|C[MH]|[MY]N|[DH]G|NE|VZ|DF|SP)[BCDFGHJ-NP-TV-Z]{3}[0-9A-Z][0-9]$"
-    Public Const REGEX_RFC As String = "^([A-Z,Ñ,&]{3,4}([0-9]{2})(0[1-9]|1[0-2])(0[1-9]|1[0-9]|2[0-9]|3[0-1])[A-Z,Ñ|\d]{3})$"
+    Public Const REGEX_RFC As String = "^([A-ZÑ&]{3,4}([0-9]{2})(0[1-9]|1[0-2])(0[1-9]|1[0-9]|2[0-9]|3[0-1])[A-ZÑ\d]{3})$"
     Public Const REGEX_UUID As String = "^[a-f0-9A-F]{8}-[a-f0-9A-F]{4}-[a-f0-9A-F]{4}-[a-f0-9A-F]{4}-[a-f0-9A-F]{12}$"
-    Public Const REGEX_ID_DOCUMENTO As String = "^([a-f0-9A-F]{8}-[a-f0-9A-F]{4}-[a-f0-9A-F]{4}-[a-f0-9A-F]{4}-[a-f0-9A-F]{12})|([0-9]{3}-[0-9]{2}-[0-9]{9})$"
+    Public Const REGEX_ID_DOCUMENTO As String = "^(?:([a-f0-9A-F]{8}-[a-f0-9A-F]{4}-[a-f0-9A-F]{4}-[a-f0-9A-F]{4}-[a-f0-9A-F]{12})|([0-9]{3}-[0-9]{2}-[0-9]{9}))$"
     Public Const REGEX_CP As String = "^\d{5}$"
     Public Const REGEX_EMAIL As String = "^[\w-]+(?:\.[\w-]+)*@(?:[\w-]+\.)+[a-zA-Z]{2,7}$"
     Public Const REGEX_SERIE As String = "^[^|]{1,25}$"
@@ -224,14 +224,14 @@ Public Class Utilities
 
     Public Const NAMESPACE_LEYENDAS_FISCALES As String = "http://www.sat.gob.mx/leyendasFiscales"
     Public Const SCHEMALOCATION_LEYENDAS_FISCALES As String = "http://www.sat.gob.mx/leyendasFiscales http://www.sat.gob.mx/sitio_internet/cfd/leyendasFiscales/leyendasFisc.xsd"
-    Public Const XSD_LEYENDAS_FISCALES As String = "ley11endasFisc.xsd"
+    Public Const XSD_LEYENDAS_FISCALES As String = "leyendasFisc.xsd"
 
     Public Const NAMESPACE_NOMINA_11 As String = "http://www.sat.gob.mx/nomina"
     Public Const SCHEMALOCATION_NOMINA_11 As String = "http://www.sat.gob.mx/nomina http://www.sat.gob.mx/sitio_internet/cfd/nomina/nomina11.xsd"
     Public Const XSD_NOMINA_11 As String = "nomina11.xsd"
 
     Public Const NAMESPACE_NOMINA_12 As String = "http://www.sat.gob.mx/nomina12"
-    Public Const SCHEMALOCATION_NOMINA_12 As String = "http://www.sat.gob.mx/nomina http://www.sat.gob.mx/sitio_internet/cfd/nomina/nomina12.xsd"
+    Public Const SCHEMALOCATION_NOMINA_12 As String = "http://www.sat.gob.mx/nomina12 http://www.sat.gob.mx/sitio_internet/cfd/nomina/nomina12.xsd"
     Public Const XSD_NOMINA_12 As String = "nomina12.xsd"
     Public Const XSD_CAT_NOMINA_12 As String = "catNomina.xsd"
 
@@ -460,10 +460,10 @@ Public Class Utilities
 
         Using dt As New DataTable
 
-            Dim propertyInfos = l.First.GetType.GetProperties
+            Dim propertyInfos = If(l.Count = 0, GetType(T).GetProperties, l.First.GetType.GetProperties)
 
             For Each pi As Reflection.PropertyInfo In propertyInfos
-                dt.Columns.Add(pi.Name, pi.PropertyType)
+                dt.Columns.Add(pi.Name, If(Nullable.GetUnderlyingType(pi.PropertyType), pi.PropertyType))
             Next
 
             For Each r As T In l
@@ -473,7 +473,7 @@ Public Class Utilities
                 For Each pi As Reflection.PropertyInfo In propertyInfos
 
                     Dim piSource As Reflection.PropertyInfo = r.GetType.GetProperty(pi.Name)
-                    row(pi.Name) = piSource.GetValue(r, Nothing)
+                    row(pi.Name) = If(piSource.GetValue(r, Nothing), NULL)
 
                 Next
 
@@ -589,7 +589,11 @@ Public Class Utilities
             End If
         End If
 
-        If antiguedad.Contains("M") Then
+        If antiguedad.Contains("W") Then
+            first = antiguedad.IndexOf("P") + 1
+            last = antiguedad.IndexOf("W")
+            _d = Convert.ToInt32(antiguedad.Substring(first, last - first)) * 7
+        ElseIf antiguedad.Contains("M") Then
             first = antiguedad.IndexOf("M") + 1
             last = antiguedad.IndexOf("D")
             d = antiguedad.Substring(first, last - first)
@@ -945,7 +949,7 @@ Public Class Utilities
         Dim num As Decimal = CDec2(dividend)
         Dim den As Decimal = CDec2(divisor)
 
-        If num = 0 Or den = 0 Then Throw New Exception
+        If den = 0 Then Throw New Exception
 
         Dim cnt As Decimal = num / den
 
