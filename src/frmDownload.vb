@@ -13,14 +13,21 @@ Public Class frmDownload
             Dim objWeb As New WebClient()
             'Now attach the progress changed event
             AddHandler objWeb.DownloadProgressChanged, AddressOf DownloadProgressChanged
+            Dim done As Boolean = False
+            Dim downloadError As Exception = Nothing
+            AddHandler objWeb.DownloadFileCompleted, Sub(s As Object, args As System.ComponentModel.AsyncCompletedEventArgs)
+                                                         downloadError = args.Error
+                                                         done = True
+                                                     End Sub
 
             'Call the download async method
             objWeb.DownloadFileAsync(New Uri(URL), filepath)
             ' Hold here until the download ends, because the Finally block closes the form and
             ' leaving early would close it mid-download.
-            While objWeb.IsBusy
+            While Not done
                 Utilities.DoEvents()
             End While
+            If downloadError IsNot Nothing Then Throw downloadError
         Catch ex As Exception
             Utilities.ErrHandler(ex, "")
         Finally
