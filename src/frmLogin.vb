@@ -85,21 +85,28 @@ Public Class frmLogin
             End If
 
             Dim oProxy As New srvCR.ConexionRemotaClient()
-            Dim oRespuesta As srvCR.RespuestaNumeroCreditosCR = Nothing
-            With oProxy
-                With oCredenciales
-                    .Usuario = txtRFC.Text.ToUpper().Trim()
-                    .Cuenta = txtCuenta.Text.ToUpper().Trim()
-                    ' The password keeps its case, unlike the other two fields, but is still
-                    ' trimmed.
-                    .Password = txtPassword.Text.Trim()
+            Try
+                Dim oRespuesta As srvCR.RespuestaNumeroCreditosCR = Nothing
+                With oProxy
+                    With oCredenciales
+                        .Usuario = txtRFC.Text.ToUpper().Trim()
+                        .Cuenta = txtCuenta.Text.ToUpper().Trim()
+                        ' The password keeps its case, unlike the other two fields, but is still
+                        ' trimmed.
+                        .Password = txtPassword.Text.Trim()
+                    End With
                 End With
-            End With
-            oRespuesta = oProxy.ObtenerNumerosCreditos(oCredenciales)
-            oProxy.Close()
-            If Not oRespuesta.OperacionExitosa Then
-                Throw New Exception(oRespuesta.ErrorGeneral & " - " & oRespuesta.ErrorDetallado)
-            End If
+                oRespuesta = oProxy.ObtenerNumerosCreditos(oCredenciales)
+                If Not oRespuesta.OperacionExitosa Then
+                    Throw New Exception(oRespuesta.ErrorGeneral & " - " & oRespuesta.ErrorDetallado)
+                End If
+            Finally
+                If oProxy.State = System.ServiceModel.CommunicationState.Faulted Then
+                    oProxy.Abort()
+                Else
+                    oProxy.Close()
+                End If
+            End Try
             ' The form closes only here. Any exception, including one from the service call,
             ' leaves it open for another try.
             Me.DialogResult = Windows.Forms.DialogResult.OK
