@@ -356,7 +356,7 @@ Partial Public Class PDF33
                     If cuantos > 0 Then
                         .AddCell(TextCell(CStr(IIf(Lang = PDF33.LangSel.SPA, "ENTREGA DE MERCANCÍA", "SHIP TO")), iTextSharp.text.Element.ALIGN_CENTER, 7, iTextSharp.text.Font.BOLD, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
                     Else
-                        .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
                     End If
                     ' The label row and the value row are added only when nameAndAddress exists. A
                     ' ship-to GLN alone raises cuantos but gets no row of its own without
@@ -963,6 +963,7 @@ Partial Public Class PDF33
                                     .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                 End If
                             Else
+                                .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                 .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                         End With
