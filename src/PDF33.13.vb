@@ -98,6 +98,7 @@ Partial Public Class PDF33
                                     ' on its own line indented by two spaces.
                                     Dim strDetalle As New StringBuilder
                                     For Each det In oCon.Determinados
+                                        If strDetalle.Length > 0 Then strDetalle.AppendLine()
                                         strDetalle.Append(IIf(Lang = LangSel.SPA, "Detalles:", "Details:"))
                                         strDetalle.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Impuesto = ", "Tax = ")).Append(det.impuesto.ToString)
                                         strDetalle.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Tasa o cuota = ", "Rate or fee = ")).Append(det.tasaOCuota)
