@@ -207,7 +207,7 @@ Partial Public Class PDF33
                         'p.Aduana 
                         If Utilities.CStr2(p.Aduana, "") <> "" Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "Aduana - ", "Customs - ")).Append(p.Aduana)
                         'p.FechaRegulVeh 
-                        If Utilities.CStr2(p.FechaRegulVeh, "") <> "" Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "Fecha Regul. Veh. - ", "Date Regul. Veh. - ")).Append(p.FechaRegulVeh)
+                        If Utilities.CDate2(p.FechaRegulVeh) <> Nothing Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "Fecha Regul. Veh. - ", "Date Regul. Veh. - ")).Append(p.FechaRegulVeh)
                         'p.Foliofiscal 
                         If Utilities.CStr2(p.Foliofiscal, "") <> "" Then .AppendLine().Append(IIf(Lang = LangSel.SPA, "Folio Fiscal - ", "Folio Fiscal - ")).Append(p.Foliofiscal)
 
