@@ -146,6 +146,12 @@ Partial Public Class PDF33
                 End If
 
                 .EndText()
+
+                If WaterMarkText <> "" Then
+                    Dim gFull As New PdfGState()
+                    gFull.FillOpacity = 1.0F
+                    .SetGState(gFull)
+                End If
                 ' --------------------------------
                 .AddTemplate(_template, TextX2, TextY2)
             End With
