@@ -262,6 +262,7 @@ Partial Public Class PDF40
 
             If isDIF = False Then
                 TblHeader = GetPdfHeader(c)
+                TblClienteDIF = Nothing
             Else
                 If isDIF = True Then
                     TblHeader = GetPdfHeaderDIF(c)
@@ -295,6 +296,7 @@ Partial Public Class PDF40
             ' Both builders above also leave their height in TblEtiquetasPersonalizadasHeight, which
             ' the budget below keeps for the custom labels; sizeLegendas already counts them.
             TblEtiquetasPersonalizadasHeight = 0
+            TblEtiquetasPersonalizadas = Nothing
 
             If c IsNot Nothing Then
                 If c.Addenda IsNot Nothing Then
@@ -518,6 +520,8 @@ Partial Public Class PDF40
             ' their heights are known for the filler calculation. They are only added to the
             ' document after the line items.
             TblTotals = GetPdfTotals(c)
+            TblFirmas = Nothing
+            TblPagare = Nothing
 
             If c IsNot Nothing Then
                 If c.Addenda IsNot Nothing Then
