@@ -151,7 +151,9 @@ Partial Public Class PDF33
                                           tfd.UUID, c.Emisor.Rfc, c.Receptor.Rfc, Dec2StrCBBTotal(CDec(c.Total)), Right2(CStr(c.Sello), 8))
             End If
         End If
-        Dim qr As Image = Image.GetInstance(CType(New ImageConverter().ConvertTo(Utilities.BarcodeImage(CBBString), GetType(Byte())), Byte()))
+        Dim bcbb As System.Drawing.Image = Utilities.BarcodeImage(CBBString)
+        Dim qr As Image = Image.GetInstance(CType(New ImageConverter().ConvertTo(bcbb, GetType(Byte())), Byte()))
+        bcbb.Dispose()
         qr.ScaleToFit(100, 100)
         Dim cbb As New PdfPCell With {.Border = Rectangle.NO_BORDER, .PaddingTop = 8, .PaddingBottom = 0,
                                       .PaddingLeft = If(derecha, 20, 0), .PaddingRight = If(derecha, 0, 20)}
