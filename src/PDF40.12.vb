@@ -194,7 +194,7 @@ Partial Public Class PDF40
 
                     If CStr2(p.TipoCadPago, "") <> "" Then
                         t1.AddCell(TextCell(If(Lang = LangSel.SPA, "Tipo de Cadena de Pago", "Type of Payment Chain"), 0, 7.0F, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0, 0.0, 2.0, 2.0))
-                        t1.AddCell(TextCell(If(CStr2(p.TipoCadPago, "") = "", Space(1), CStr2(p.TipoCadPago, "") & " - " & DBCatalogos.GetTipoCadenaPago(CStr2(p.TipoCadPago, "")).Descripcion), 0, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0, 0.0, 2.0, 2.0))
+                        t1.AddCell(TextCell(If(CStr2(p.TipoCadPago, "") = "", Space(1), CStr2(p.TipoCadPago, "") & " - " & If(DBCatalogos.GetTipoCadenaPago(CStr2(p.TipoCadPago, "")) Is Nothing, "", DBCatalogos.GetTipoCadenaPago(CStr2(p.TipoCadPago, "")).Descripcion)), 0, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0, 0.0, 2.0, 2.0))
                         k += 2
                     End If
 
