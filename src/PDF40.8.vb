@@ -40,8 +40,8 @@ Partial Public Class PDF40
             If CStr2(c.Complemento.ComercioExterior.TipoOperacion, "") <> "" Then
                 .AddCell(TextCell(IIf(Me.Lang = LangSel.SPA, "Tipo Operación", "Operation Type"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 .AddCell(TextCell(c.Complemento.ComercioExterior.TipoOperacion & " - " & TipoOperacionD, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                n += 2
             End If
-            n += 2
 
             If CStr2(c.Complemento.ComercioExterior.MotivoTraslado, "") <> "" Then
                 .AddCell(TextCell(IIf(Me.Lang = LangSel.SPA, "Motivo Traslado", "Reason for Transfer"), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
@@ -456,11 +456,10 @@ Partial Public Class PDF40
                                     ' newline, B, which prints as A on one line and B on the next.
                                     DestinatarioDomicilio.AppendLine().Append(FormatAddress(dd.Calle, dd.NumeroExterior, dd.NumeroInterior, ColoniaD, LocalidadD, dd.Referencia, dd.CodigoPostal, MunicipioD, EstadoD, PaisD, ""))
                                 Next
-                                ' Added only when the recipient has at least one address. It holds
-                                ' all of that recipient's addresses in the third column.
-                                .AddCell(TextCell(DestinatarioDomicilio.ToString().Trim(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                         End If
+                        ' One cell holds all of that recipient's addresses in the third column.
+                        .AddCell(TextCell(DestinatarioDomicilio.ToString().Trim(), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     Next
                 End With
                 table.AddCell(tDestinatario)
