@@ -5,12 +5,14 @@ Imports P = DescargaDesk.Tests.PrincipalTests
 
 ''' <summary>
 ''' El PDF y el reporte de conceptos de CFDI 4.0 y 3.3, desde la ventana principal, y las reglas en
-''' que descansan: un comprobante con complemento, uno con addenda y uno sin nada.
+''' que descansan: un comprobante con complemento, uno con addenda, uno sin nada, uno con una parte
+''' cuya clave no está en el catálogo y, en 4.0, uno con dos complementos que cabe en una página.
 ''' </summary>
 <Collection("Servidor")>
 Public Class PDFReporteTests
     Private ReadOnly servidor As ServidorFixture
     Const B1 As String = "C999C3EC-3BFD-573B-8852-077584717D81", B4 As String = "771B79F5-C095-59C5-8124-3C221AE34636"
+    Const PARTE As String = "</cfdi:Impuestos><cfdi:Parte ClaveProdServ=""43211706"" Cantidad=""1"" Descripcion=""Teclado""/></cfdi:Concepto>"
 
     Public Sub New(servidor As ServidorFixture)
         Me.servidor = servidor
@@ -99,6 +101,12 @@ Public Class PDFReporteTests
         Dim texto = TextoPDF(Utilities.GenerarPDF40(sinNada, False, plantilla, logo))
         Assert.DoesNotContain("Factura de equipo", texto)
         Assert.DoesNotContain("Fecha de Pago", texto)
+        Dim conParte = Comprobante40.LoadFromXml(Datos("A101.xml").Replace("</cfdi:Impuestos></cfdi:Concepto>", PARTE), "")
+        Assert.Contains("Teclado", TextoPDF(Utilities.GenerarPDF40(conParte, False, plantilla, logo)))
+        Dim dosComplementos = Comprobante40.LoadFromXml(Datos("A101.xml").Replace("<cfdi:Complemento>", "<cfdi:Complemento>" &
+            "<leyendasFisc:LeyendasFiscales xmlns:leyendasFisc=""http://www.sat.gob.mx/leyendasFiscales"" version=""1.0""><leyendasFisc:Leyenda textoLeyenda=""Leyenda fiscal""/></leyendasFisc:LeyendasFiscales>" &
+            "<implocal:ImpuestosLocales xmlns:implocal=""http://www.sat.gob.mx/implocal"" version=""1.0"" TotaldeRetenciones=""0.00"" TotaldeTraslados=""64.00""><implocal:TrasladosLocales ImpLocTrasladado=""ISH"" TasadeTraslado=""2.00"" Importe=""64.00""/></implocal:ImpuestosLocales>"), "")
+        Assert.Equal(1, New PdfReader(Utilities.GenerarPDF40(dosComplementos, False, plantilla, logo)).NumberOfPages)
     End Sub
 
     <Fact>
@@ -115,6 +123,8 @@ Public Class PDFReporteTests
         Assert.Contains("ISH", TextoPDF(Utilities.GenerarPDF(locales, False, plantilla, logo)))
         Assert.Contains(conAddenda.Addenda.TituloPersonalizado, TextoPDF(Utilities.GenerarPDF(conAddenda, False, plantilla, logo)))
         Assert.DoesNotContain(conAddenda.Addenda.TituloPersonalizado, TextoPDF(Utilities.GenerarPDF(sinNada, False, plantilla, logo)))
+        Dim conParte = Comprobante33.LoadFromXml(Datos("B1.xml").Replace("</cfdi:Impuestos></cfdi:Concepto>", PARTE), "")
+        Assert.Contains("Teclado", TextoPDF(Utilities.GenerarPDF(conParte, False, plantilla, logo)))
     End Sub
 
 End Class
