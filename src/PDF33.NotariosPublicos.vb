@@ -17,7 +17,7 @@ Partial Public Class PDF33
     Private Function GetPdfNotariosPublicos(ByVal c As Comprobante33) As PdfPTable
         ' Border mask shared by every cell in this block. It is all borders when the complement
         ' labels are configured with borders, otherwise no borders.
-        Dim dfault As Int32 = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes As Int32 = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
         ' The master table has a single 572-wide column, so each section table added below takes
         ' one full-width row. Every section table is also built 572 wide, and its column widths
         ' must sum to that: 100+100+100+272, 114*4+116, 72+500 and 190+192+190 are all 572.
@@ -32,22 +32,22 @@ Partial Public Class PDF33
                 With t
                     ' The title spans .NumberOfColumns, so it stays full-width if the column list
                     ' above changes.
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "NOTARIOS PúBLICOS", "NOTARY")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
-                    .AddCell(TextCell("CURP", 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Núm. Notario", "Notary Number")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Entidad Federativa", "Federal Entity")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Adscripción", "Affiliation")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "NOTARIOS PúBLICOS", "NOTARY")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
+                    .AddCell(TextCell("CURP", 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Núm. Notario", "Notary Number")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Entidad Federativa", "Federal Entity")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Adscripción", "Affiliation")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
 
-                    .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosNotario.CURP, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosNotario.CURP, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     ' The notary number is printed only when CInt2 gives a value above zero. Zero,
                     ' negatives and anything CInt2 falls back to 0 for produce a blank cell.
                     If CInt2(c.Complemento.NotariosPublicos.DatosNotario.NumNotaria, 0) > 0 Then
-                        .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosNotario.NumNotaria, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosNotario.NumNotaria, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Else
                         ' The blank " " cell keeps the cell count at four, so the following values
                         ' stay under their labels. Dropping it would shift Entidad Federativa and
                         ' Adscripción one column left.
-                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     End If
                     ' The catalog lookup may return Nothing for an unknown code. The cell then
                     ' shows the code followed by " - " and no description, for example "XX - ".
@@ -60,8 +60,8 @@ Partial Public Class PDF33
                         CFdescripcion = ""
                     End If
 
-                    .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosNotario.EntidadFederativa, "") + " - " + CFdescripcion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosNotario.Adscripcion, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosNotario.EntidadFederativa, "") + " - " + CFdescripcion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosNotario.Adscripcion, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
 
                 End With
                 tblmaster.AddCell(t)
@@ -74,48 +74,48 @@ Partial Public Class PDF33
                 ' so the row always stays five cells wide.
                 T2 = NewPdfTable(572.0F, {114.0F, 114.0F, 114.0F, 114.0F, 116.0F}, 7, 0, False)
                 With T2
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DATOS OPERACIÓN", "OPERATION DATA")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Núm. Instrumento Notarial", " No. Notarial Instrument")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Fecha Inst. Notarial", "Date of Notarial Instrument")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Monto Operación", "Operation Amount")), 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell("Subtotal", 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell("IVA", 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DATOS OPERACIÓN", "OPERATION DATA")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Núm. Instrumento Notarial", " No. Notarial Instrument")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Fecha Inst. Notarial", "Date of Notarial Instrument")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Monto Operación", "Operation Amount")), 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell("Subtotal", 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell("IVA", 2, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
 
 
                     ' Only the -1 result leaves this cell blank. Zero and any other number are
                     ' printed, unlike the notary number above, which hides anything not greater
                     ' than zero.
                     If CInt2(c.Complemento.NotariosPublicos.DatosOperacion.NumInstrumentoNotarial, 0) <> -1 Then
-                        .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosOperacion.NumInstrumentoNotarial, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosOperacion.NumInstrumentoNotarial, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Else
-                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     End If
                     ' CDate2 is compared with Nothing, which for a Date means the default Date
                     ' value. A date that comes back as that default gets a blank cell instead of
                     ' being printed.
                     If CDate2(c.Complemento.NotariosPublicos.DatosOperacion.FechaInstNotarial) <> Nothing Then
-                        .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosOperacion.FechaInstNotarial, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosOperacion.FechaInstNotarial, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Else
-                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     End If
 
                     ' The three amounts use the same -1 test, so a zero amount is still printed.
                     ' They are formatted with the current DecimalDigits and CurrencySymbol and
                     ' right-aligned under right-aligned labels.
                     If CDec2(c.Complemento.NotariosPublicos.DatosOperacion.MontoOperacion, 0D) <> -1 Then
-                        .AddCell(TextCell(CStr2(Dec2Str(c.Complemento.NotariosPublicos.DatosOperacion.MontoOperacion, DecimalDigits, CurrencySymbol, False), ""), 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(CStr2(Dec2Str(c.Complemento.NotariosPublicos.DatosOperacion.MontoOperacion, DecimalDigits, CurrencySymbol, False), ""), 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Else
-                        .AddCell(TextCell(" ", 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     End If
                     If CDec2(c.Complemento.NotariosPublicos.DatosOperacion.Subtotal, 0D) <> -1 Then
-                        .AddCell(TextCell(CStr2(Dec2Str(c.Complemento.NotariosPublicos.DatosOperacion.Subtotal, DecimalDigits, CurrencySymbol, False), ""), 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(CStr2(Dec2Str(c.Complemento.NotariosPublicos.DatosOperacion.Subtotal, DecimalDigits, CurrencySymbol, False), ""), 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Else
-                        .AddCell(TextCell(" ", 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     End If
                     If CDec2(c.Complemento.NotariosPublicos.DatosOperacion.IVA, 0D) <> -1 Then
-                        .AddCell(TextCell(CStr2(Dec2Str(c.Complemento.NotariosPublicos.DatosOperacion.IVA, DecimalDigits, CurrencySymbol, False), ""), 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(CStr2(Dec2Str(c.Complemento.NotariosPublicos.DatosOperacion.IVA, DecimalDigits, CurrencySymbol, False), ""), 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Else
-                        .AddCell(TextCell(" ", 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 2, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     End If
                 End With
                 tblmaster.AddCell(T2)
@@ -128,9 +128,9 @@ Partial Public Class PDF33
             If c.Complemento.NotariosPublicos.DescInmuebles.DescripcionDeInmuebles.Count > 0 Then
                 T3 = NewPdfTable(572.0F, {72.0F, 500.0F}, 7, 0, False)
                 With T3
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DESCRIPCIÓN INMUEBLE", "PROPERTY DESC.")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Tipo Inmueble", "Type of Property")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Dirección", "Address")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DESCRIPCIÓN INMUEBLE", "PROPERTY DESC.")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Tipo Inmueble", "Type of Property")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Dirección", "Address")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     ' Each property adds exactly two cells, its type and its full address, so
                     ' every property takes one row of the two-column table.
                     For Each d As DescInmueble In c.Complemento.NotariosPublicos.DescInmuebles.DescripcionDeInmuebles
@@ -144,7 +144,7 @@ Partial Public Class PDF33
                             Adescripcion = ""
                         End If
 
-                        .AddCell(TextCell(d.TipoInmueble + " - " + Adescripcion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(d.TipoInmueble + " - " + Adescripcion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                         Dim str As StringBuilder = New StringBuilder()
                         With str
                             ' The street line is always written first and without a leading line
@@ -196,7 +196,7 @@ Partial Public Class PDF33
                             .AppendLine().Append(IIf(Lang = LangSel.SPA, "Código Postal", "ZIP Code")).Append(" - ").Append(CStr2(d.CodigoPostal, ""))
                         End With
 
-                        .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Next
                 End With
                 tblmaster.AddCell(T3)
@@ -210,12 +210,12 @@ Partial Public Class PDF33
             ' list or single party writes " " to keep that width.
             T4 = NewPdfTable(572.0F, {190.0F, 192.0F, 190.0F}, 7, 0, False)
             With T4
-                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DATOS ENAJENANTE(S)", "TRANSFEROR(S) DATA")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
-                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Copropiedad", "Co-ownership")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Datos Enajenantes", "Data Transferors")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Datos Un Enajenante", "Data Transferor")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DATOS ENAJENANTE(S)", "TRANSFEROR(S) DATA")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
+                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Copropiedad", "Co-ownership")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Datos Enajenantes", "Data Transferors")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Datos Un Enajenante", "Data Transferor")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 ' The co-ownership value is printed as given, with no catalog lookup.
-                .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosEnajenante.CoproSocConyugalE, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosEnajenante.CoproSocConyugalE, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 If c.Complemento.NotariosPublicos.DatosEnajenante.DatosEnajenantesCopSC IsNot Nothing Then
                     ' A list object with no entries still writes a blank cell, so the
                     ' single-transferor cell stays in the third column.
@@ -248,12 +248,12 @@ Partial Public Class PDF33
                             End With
                         Next
 
-                        .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Else
-                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     End If
                 Else
-                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 End If
                 If c.Complemento.NotariosPublicos.DatosEnajenante.DatosUnEnajenante IsNot Nothing Then
                     ' The single transferor is written without indentation and without a
@@ -273,9 +273,9 @@ Partial Public Class PDF33
                             .AppendLine().Append("CURP - ").Append(CStr2(d.CURP, ""))
                         End If
                     End With
-                    .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 Else
-                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 End If
 
             End With
@@ -288,11 +288,11 @@ Partial Public Class PDF33
         If c.Complemento.NotariosPublicos IsNot Nothing AndAlso c.Complemento.NotariosPublicos.DatosAdquiriente IsNot Nothing Then
             T5 = NewPdfTable(572.0F, {190.0F, 192.0F, 190.0F}, 7, 0, False)
             With T5
-                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DATOS ADQUIRIENTE(S)", "ACQUIRER(S) DATA")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
-                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Copropiedad", "Co-ownership")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Datos Adquirientes", "Acquirers Data ")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Datos Un Adquiriente", "Acquirer Data ")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
-                .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosAdquiriente.CoproSocConyugalE, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "DATOS ADQUIRIENTE(S)", "ACQUIRER(S) DATA")), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2.0F, 0, 2, 2, .NumberOfColumns))
+                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Copropiedad", "Co-ownership")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Datos Adquirientes", "Acquirers Data ")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA, "Datos Un Adquiriente", "Acquirer Data ")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                .AddCell(TextCell(CStr2(c.Complemento.NotariosPublicos.DatosAdquiriente.CoproSocConyugalE, ""), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 If c.Complemento.NotariosPublicos.DatosAdquiriente.DatosAdquirientesCopSC IsNot Nothing Then
                     ' In this class the list of acquirers is the DatosAdquirienteCopSC property
                     ' itself. An empty list writes a blank cell, as for transferors.
@@ -317,12 +317,12 @@ Partial Public Class PDF33
                                 .AppendLine().Append("    ").Append(IIf(Lang = LangSel.SPA, "Porcentaje", "Percentage")).Append(" - ").Append(Dec2Str(de.Porcentaje, 2, "", False)).Append("%").AppendLine()
                             End With
                         Next
-                        .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     Else
-                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                        .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                     End If
                 Else
-                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 End If
                 If c.Complemento.NotariosPublicos.DatosAdquiriente.DatosUnAdquiriente IsNot Nothing Then
                     ' The single acquirer is written unindented and with no percentage line,
@@ -342,9 +342,9 @@ Partial Public Class PDF33
                             .AppendLine().Append("CURP - ").Append(CStr2(d.CURP, ""))
                         End If
                     End With
-                    .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(str.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 Else
-                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, dfault, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
+                    .AddCell(TextCell(" ", 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0, 2, 2, 1))
                 End If
 
             End With

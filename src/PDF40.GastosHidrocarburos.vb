@@ -14,10 +14,10 @@ Partial Public Class PDF40
     ''' so call this only when that complement is present.
     ''' </summary>
     Private Function GetPdfGastosHidrocarburos(c As CFDI4_0.Comprobante40) As iTextSharp.text.pdf.PdfPTable
-        Dim BORDERS As Integer
+        Dim bordes As Integer
         ' One switch controls every cell border in this section. The value is ALLBORDERS when the
-        ' layout asks for borders, and 0 otherwise.
-        BORDERS = If(PDFLayout.ComplementosEtiquetas.Bordes = True,
+        ' layout asks for bordes, and 0 otherwise.
+        bordes = If(PDFLayout.ComplementosEtiquetas.Bordes = True,
            ALLBORDERS, 0)
 
         'Hacemos una tabla como contenedor
@@ -34,16 +34,16 @@ Partial Public Class PDF40
                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                          "GASTOS HIDROCARBUROS",
                          "GASTOS HIDROCARBUROS")), 1, 7, 1,
-                         PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, BORDERS, 1,
+                         PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1,
                          PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
 
                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                          "Número de contrato",
-                          "Contract number")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                          "Contract number")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                          PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 ' The contract number is always printed, with no empty check, unlike the
                 ' contractual area below.
-                .AddCell(TextCell(c.Complemento.GastosHidrocarburos.NumeroContrato, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                .AddCell(TextCell(c.Complemento.GastosHidrocarburos.NumeroContrato, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                          PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
                 ' In Visual Basic a Nothing string compares equal to "", so a missing or empty
@@ -51,9 +51,9 @@ Partial Public Class PDF40
                 If c.Complemento.GastosHidrocarburos.AreaContractual <> "" Then
                     .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                          "Área contractual",
-                          "Contractual area")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                          "Contractual area")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                          PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                    .AddCell(TextCell(c.Complemento.GastosHidrocarburos.AreaContractual, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                    .AddCell(TextCell(c.Complemento.GastosHidrocarburos.AreaContractual, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                          PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                 End If
             End With
@@ -75,35 +75,35 @@ Partial Public Class PDF40
                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                     "EROGACION " & x,
                                     "DELIVERY " & x)), 1, 7, 1,
-                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, BORDERS, 1,
+                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1,
                                     PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
 
                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                     "Tipo de erogación",
-                                    "Type of distribution")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                    "Type of distribution")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                          PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                            .AddCell(TextCell(erogacion.TipoErogacion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                            .AddCell(TextCell(erogacion.TipoErogacion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                          PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                     "Monto erogación",
-                                    "Erogation amount")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                    "Erogation amount")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                         PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             ' Amounts go through Dec2Str with the document's DecimalDigits and
                             ' CurrencySymbol, so all money values in this section share one
                             ' format.
                             .AddCell(TextCell(Dec2Str(erogacion.MontocuErogacion, DecimalDigits,
-                                         CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                         CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                          PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                     "Porcentaje",
-                                    "Percentage")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                    "Percentage")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                         PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             ' The percentage is converted with CStr rather than Dec2Str, so it
                             ' follows the current culture's number format and gets no currency
                             ' symbol or fixed decimals.
-                            .AddCell(TextCell(CStr(erogacion.Porcentaje), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                            .AddCell(TextCell(CStr(erogacion.Porcentaje), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                          PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
                         End With
@@ -131,14 +131,14 @@ Partial Public Class PDF40
                                         .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                 "DOCUMENTO RELACIONADO " & y,
                                                 "RELATED DOCUMENT " & y)), 1, 7, 1,
-                                                PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, BORDERS, 1,
+                                                PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
 
                                         .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                 "Origen erogación",
-                                                "Origin erogation")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                "Origin erogation")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                        .AddCell(TextCell(documentoRelacionado.OrigenErogacion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                        .AddCell(TextCell(documentoRelacionado.OrigenErogacion, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         ' The origin, month and total fields are always added, so
                                         ' b is at least 6 before any optional field.
@@ -147,7 +147,7 @@ Partial Public Class PDF40
 
                                         .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                 "Mes",
-                                                "Month")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                "Month")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         Dim l As String = ""
                                         ' When the month code has no catalog entry, the month cell
@@ -156,14 +156,14 @@ Partial Public Class PDF40
                                         If Not m Is Nothing Then
                                             l = m.Descripcion
                                         End If
-                                        .AddCell(TextCell(l, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                        .AddCell(TextCell(l, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         b += 2
 
 
                                         .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Monto total erogaciones",
-                                                    "Total expenditure")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Total expenditure")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         ' -1 marks an absent amount. For the total, the label row
                                         ' is still printed and only the value is left blank. The
@@ -171,7 +171,7 @@ Partial Public Class PDF40
                                         ' both cells when they equal -1, so only this row always
                                         ' counts toward b.
                                         .AddCell(TextCell(CStr(IIf((documentoRelacionado.MontoTotalErogaciones <> -1),
-                                                     Dec2Str(documentoRelacionado.MontoTotalErogaciones, DecimalDigits, CurrencySymbol, False), "")), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                     Dec2Str(documentoRelacionado.MontoTotalErogaciones, DecimalDigits, CurrencySymbol, False), "")), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         b += 2
 
@@ -181,9 +181,9 @@ Partial Public Class PDF40
 
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Folio fiscal vínculado",
-                                                    "Fiscal folio linked")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Fiscal folio linked")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                            .AddCell(TextCell(documentoRelacionado.FolioFiscalVinculado, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                            .AddCell(TextCell(documentoRelacionado.FolioFiscalVinculado, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -193,9 +193,9 @@ Partial Public Class PDF40
                                         If documentoRelacionado.FechaFolioFiscalVinculadoSpecified = True Then
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Fecha folio fiscal",
-                                                    "Fiscal folio date")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Fiscal folio date")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                            .AddCell(TextCell(CStr(documentoRelacionado.FechaFolioFiscalVinculado), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                            .AddCell(TextCell(CStr(documentoRelacionado.FechaFolioFiscalVinculado), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -205,9 +205,9 @@ Partial Public Class PDF40
 
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "RFC proveedor",
-                                                    "RFC provider")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "RFC provider")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                            .AddCell(TextCell(documentoRelacionado.RFCProveedor, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                            .AddCell(TextCell(documentoRelacionado.RFCProveedor, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -219,10 +219,10 @@ Partial Public Class PDF40
                                         If documentoRelacionado.MontoTotalIVA <> -1 Then
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Monto total IVA",
-                                                    "Total amount VAT")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Total amount VAT")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             .AddCell(TextCell(Dec2Str(documentoRelacionado.MontoTotalIVA,
-                                                    DecimalDigits, CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    DecimalDigits, CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -230,10 +230,10 @@ Partial Public Class PDF40
                                         If documentoRelacionado.MontoRetencionISR <> -1 Then
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                    "Monto retención ISR",
-                                                   "ISR withholding amount")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                   "ISR withholding amount")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                       PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             .AddCell(TextCell(Dec2Str(documentoRelacionado.MontoRetencionISR, DecimalDigits,
-                                                       CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                       CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                       PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -241,10 +241,10 @@ Partial Public Class PDF40
                                         If documentoRelacionado.MontoRetencionIVA <> -1 Then
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                    "Monto retención IVA",
-                                                   "VAT withholding amount")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                   "VAT withholding amount")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                       PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             .AddCell(TextCell(Dec2Str(documentoRelacionado.MontoRetencionIVA, DecimalDigits,
-                                                       CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                       CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -252,10 +252,10 @@ Partial Public Class PDF40
                                         If documentoRelacionado.MontoRetencionOtrosImpuestos <> -1 Then
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                    "Monto retención otros impuestos",
-                                                   "Amount withholding other taxes")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                   "Amount withholding other taxes")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                       PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             .AddCell(TextCell(Dec2Str(documentoRelacionado.MontoRetencionOtrosImpuestos, DecimalDigits,
-                                                       CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                       CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -264,9 +264,9 @@ Partial Public Class PDF40
 
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                    "Número pedimento vínculado",
-                                                   "Linked pedimento number")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                   "Linked pedimento number")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                       PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                            .AddCell(TextCell(documentoRelacionado.NumeroPedimentoVinculado, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                            .AddCell(TextCell(documentoRelacionado.NumeroPedimentoVinculado, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                       PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -282,9 +282,9 @@ Partial Public Class PDF40
 
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Clave pedimento vínculado",
-                                                    "Pedimento linked code")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Pedimento linked code")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                            .AddCell(TextCell(documentoRelacionado.ClavePedimentoVinculado + " - " + v, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                            .AddCell(TextCell(documentoRelacionado.ClavePedimentoVinculado + " - " + v, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -298,9 +298,9 @@ Partial Public Class PDF40
                                             Dim w As String = If(c_ClavePagoPedimento IsNot Nothing, c_ClavePagoPedimento.Descripcion, "")
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Clave pago pedimento vínculado",
-                                                    "Payment code pedimento linked")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Payment code pedimento linked")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                            .AddCell(TextCell(documentoRelacionado.ClavePagoPedimentoVinculado + " - " + w, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                            .AddCell(TextCell(documentoRelacionado.ClavePagoPedimentoVinculado + " - " + w, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -308,10 +308,10 @@ Partial Public Class PDF40
                                         If documentoRelacionado.MontoIVAPedimento <> -1 Then
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                 "Monto IVA pedimento",
-                                                "VAT amount pedimento")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                "VAT amount pedimento")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             .AddCell(TextCell(Dec2Str(documentoRelacionado.MontoIVAPedimento, DecimalDigits,
-                                                    CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -319,10 +319,10 @@ Partial Public Class PDF40
                                         If documentoRelacionado.OtrosImpuestosPagadosPedimento <> -1 Then
                                             .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                "Otros impuestos pagados pedimento",
-                                               "Other taxes paid pedimento")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                               "Other taxes paid pedimento")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                    PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             .AddCell(TextCell(Dec2Str(documentoRelacionado.OtrosImpuestosPagadosPedimento,
-                                                   DecimalDigits, CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                   DecimalDigits, CurrencySymbol, False), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                    PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                             b += 2
                                         End If
@@ -338,7 +338,7 @@ Partial Public Class PDF40
                                         ' = 0 and one blank is added. If the cell count per field
                                         ' changes, recheck this arithmetic.
                                         For i As Integer = 0 To counter
-                                            .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                            .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                         Next
                                     End With
@@ -359,7 +359,7 @@ Partial Public Class PDF40
                                         .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "ACTIVIDAD " & n,
                                                     "ACTIVITY " & n)), 1, 7, 1,
-                                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, BORDERS, 1,
+                                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
                                         ' A missing catalog entry leaves the activity description
                                         ' empty, and the cell shows just the code and " - ".
@@ -367,9 +367,9 @@ Partial Public Class PDF40
                                         Dim i As String = If(c_Actividad IsNot Nothing, c_Actividad.Actividad_Petrolera, "")
                                         .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Actividad relacionada",
-                                                    "Related activity")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Related activity")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                        .AddCell(TextCell(actividad.ActividadRelacionada + " - " + i, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                        .AddCell(TextCell(actividad.ActividadRelacionada + " - " + i, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                     End With
 
@@ -392,16 +392,16 @@ Partial Public Class PDF40
                                                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "SUBACTIVIDADES Y TAREAS RELACIONADAS ",
                                                     "SUBACTIVITIES AND RELATED ASKS ")), 1, 7, 1,
-                                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, BORDERS, 1,
+                                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
 
                                                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Subactividad relacionada",
-                                                    "Related subactivity")), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Related subactivity")), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "Tareas relacionadas",
-                                                    "Related asks")), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    "Related asks")), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                      PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
 
@@ -412,7 +412,7 @@ Partial Public Class PDF40
                                                     ' by " - ".
                                                     Dim c_SubActividad As DBCatalogos.c_SubActividad = DBCatalogos.GetSubActividad(subActividad.SubActividadRelacionada)
                                                     Dim k As String = If(c_SubActividad IsNot Nothing, c_SubActividad.Descripcion_SubActividad_Petrolera, "")
-                                                    .AddCell(TextCell(subActividad.SubActividadRelacionada + " - " + k, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    .AddCell(TextCell(subActividad.SubActividadRelacionada + " - " + k, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                            PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
                                                     Dim l As Integer = 0
@@ -437,17 +437,17 @@ Partial Public Class PDF40
                                                                 End If
 
                                                             Next
-                                                            .AddCell(TextCell(GastosHidrocarburosroaSubActividadesRelacionadasTareas.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                            .AddCell(TextCell(GastosHidrocarburosroaSubActividadesRelacionadasTareas.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                               PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                         Else
-                                                            .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                            .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                                 PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                         End If
                                                     Else
                                                         ' When Tareas is Nothing, one blank cell stands in
                                                         ' the tasks column, so the next subactivity still
                                                         ' starts in the left column of the two-column grid.
-                                                        .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                        .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                                 PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                     End If
 
@@ -472,14 +472,14 @@ Partial Public Class PDF40
                                         .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "CENTRO COSTOS " & p,
                                                     "CENTER COSTS " & p)), 1, 7, 1,
-                                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, BORDERS, 1,
+                                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
 
                                         .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                "Campo",
-                                               "Field")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                               "Field")), 0, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                 PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
-                                        .AddCell(TextCell(centroCosto.Campo, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                        .AddCell(TextCell(centroCosto.Campo, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                 PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                     End With
 
@@ -497,23 +497,23 @@ Partial Public Class PDF40
                                                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                     "YACIMIENTOS Y POZOS ",
                                                     "DEPOSITS AND OIL WELLS ")), 1, 7, 1,
-                                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, BORDERS, 1,
+                                                    PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, bordes, 1,
                                                     PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
 
                                                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                "Yacimiento",
-                                               "Deposit")), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                               "Deposit")), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                 PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                 .AddCell(TextCell(CStr(IIf(Lang = LangSel.SPA,
                                                "Pozos",
-                                               "Oil wells")), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                               "Oil wells")), 1, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                 PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                 ' Each deposit adds its name cell first, and the
                                                 ' wells cell or a blank follows, so every pass adds
                                                 ' two cells.
                                                 For Each YacimientosPozo As GastosHidrocarburosErogacionCentroCostosYacimientos In centroCosto.Yacimientos
                                                     q += 1
-                                                    .AddCell(TextCell(YacimientosPozo.Yacimiento, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                    .AddCell(TextCell(YacimientosPozo.Yacimiento, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                                PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
 
                                                     Dim r As Integer = 0
@@ -533,17 +533,17 @@ Partial Public Class PDF40
                                                                     .Append("  ").Append(If(pozo.Pozo IsNot Nothing, pozo.Pozo.ToString(), ""))
                                                                 End If
                                                             Next
-                                                            .AddCell(TextCell(GastosHidrocarburoseroYacimientosRelacionadosPozos.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                            .AddCell(TextCell(GastosHidrocarburoseroYacimientosRelacionadosPozos.ToString, 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                                        PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                         Else
-                                                            .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                            .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                             PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                         End If
                                                     Else
                                                         ' When Pozos is Nothing, a blank cell fills the
                                                         ' wells column, so the next deposit still lines up
                                                         ' under "Yacimiento".
-                                                        .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, BORDERS, 1,
+                                                        .AddCell(TextCell(Space(1), 0, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, bordes, 1,
                                                         PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                                                     End If
                                                 Next
