@@ -281,16 +281,16 @@ Imports CALNOFEN.DescargaDesk.CFDI3_3
                 .NewLineHandling = NewLineHandling.Replace
             End With
             Dim _return As String = ""
-            Using _stringWriter As New MemoryStream
-                Using _streamWriter As New StreamWriter(_stringWriter, Encoding.UTF8)
+            Using _memoryStream As New MemoryStream
+                Using _streamWriter As New StreamWriter(_memoryStream, Encoding.UTF8)
                     Using _xmlWriter As XmlWriter = XmlWriter.Create(_streamWriter, _xmlWriterSettings)
                         Dim serializer As XmlSerializer
                         serializer = New XmlSerializer(GetType(Retenciones1))
                         serializer.Serialize(_xmlWriter, Me, namespaces)
                         ' Rewind so the reader starts from the first byte written. The
                         ' StreamReader consumes the byte order mark that Encoding.UTF8 writes.
-                        _stringWriter.Position = 0
-                        Using sr As New StreamReader(_stringWriter, System.Text.Encoding.UTF8)
+                        _memoryStream.Position = 0
+                        Using sr As New StreamReader(_memoryStream, System.Text.Encoding.UTF8)
                             _return = sr.ReadToEnd()
                         End Using
 

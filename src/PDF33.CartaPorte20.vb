@@ -1296,9 +1296,9 @@ Partial Public Class PDF33
                         ' unknown, it prints as "code - ".
                         If CStr2(c.Complemento.CartaPorte20.Mercancias.TransporteFerroviario.TipoDeServicio, "") <> "" Then
                             Dim tiposerv As DBCatalogos.c_TipoDeServicio = DBCatalogos.GetTipoDeServicio(c.Complemento.CartaPorte20.Mercancias.TransporteFerroviario.TipoDeServicio)
-                            Dim asss As String = If(tiposerv IsNot Nothing, tiposerv.Descripcion, "")
+                            Dim descTipoServicio As String = If(tiposerv IsNot Nothing, tiposerv.Descripcion, "")
                             .AddCell(TextCell(IIf(Lang = LangSel.SPA, "Tipo De Servicio", "Service Type"), ALIGN_LEFT, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2))
-                            .AddCell(TextCell(c.Complemento.CartaPorte20.Mercancias.TransporteFerroviario.TipoDeServicio & " - " & asss, ALIGN_LEFT, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2))
+                            .AddCell(TextCell(c.Complemento.CartaPorte20.Mercancias.TransporteFerroviario.TipoDeServicio & " - " & descTipoServicio, ALIGN_LEFT, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2))
                             c1 += 2
                         End If
 
@@ -1306,9 +1306,9 @@ Partial Public Class PDF33
                         ' - " result when it is unknown.
                         If CStr2(c.Complemento.CartaPorte20.Mercancias.TransporteFerroviario.TipoDeTrafico, "") <> "" Then
                             Dim traf As DBCatalogos.c_TipoDeTrafico = DBCatalogos.GetTipoDeTrafico(c.Complemento.CartaPorte20.Mercancias.TransporteFerroviario.TipoDeTrafico)
-                            Dim afaf As String = If(traf IsNot Nothing, traf.Descripcion, "")
+                            Dim descTipoTrafico As String = If(traf IsNot Nothing, traf.Descripcion, "")
                             .AddCell(TextCell(IIf(Lang = LangSel.SPA, "Tipo De Trafico", "Tipo De Trafico"), ALIGN_LEFT, 7, 1, PDFLayout.ComplementosEtiquetas.ColorNegrita, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2))
-                            .AddCell(TextCell(c.Complemento.CartaPorte20.Mercancias.TransporteFerroviario.TipoDeTrafico & " - " & afaf, ALIGN_LEFT, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2))
+                            .AddCell(TextCell(c.Complemento.CartaPorte20.Mercancias.TransporteFerroviario.TipoDeTrafico & " - " & descTipoTrafico, ALIGN_LEFT, 7, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2))
                             c1 += 2
                         End If
 

@@ -277,8 +277,8 @@ Partial Public Class PDF40
             Dim strXml As String = ""
 
             Using msXml As New MemoryStream
-                Using swCtaHabiente As New StreamWriter(msXml, Encoding.UTF8)
-                    Using writerXml As XmlWriter = XmlWriter.Create(swCtaHabiente, XmlWriterSettings)
+                Using swXml As New StreamWriter(msXml, Encoding.UTF8)
+                    Using writerXml As XmlWriter = XmlWriter.Create(swXml, XmlWriterSettings)
                         Dim serializerObj As New XmlSerializer(GetType(InfoFormatoPDF))
                         serializerObj.Serialize(writerXml, Me)
                         msXml.Position = 0

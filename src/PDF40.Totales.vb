@@ -141,11 +141,11 @@ Partial Public Class PDF40
 
             If Not String.IsNullOrEmpty(c.Exportacion) Then
                 ' The export row is left out when the code is not found in the catalog.
-                Dim experiment = GetV4_c_Exportacion(c.Exportacion)
-                If experiment IsNot Nothing Then
+                Dim exportacion = GetV4_c_Exportacion(c.Exportacion)
+                If exportacion IsNot Nothing Then
                     .AddCell(TextCell(IIf(Lang = LangSel.SPA, "EXPORTACION", "EXPORT"), 0, 7, 1,
                                       PDFLayout.Conceptos.ColorNegrita, WHITE, 0, 1, GRAY, 2, 0, 2, 2, 1))
-                    .AddCell(TextCell(c.Exportacion & " - " & experiment.Descripcion, 0, 7, 0,
+                    .AddCell(TextCell(c.Exportacion & " - " & exportacion.Descripcion, 0, 7, 0,
                                       PDFLayout.Conceptos.ColorNormal, WHITE, 0, 1, GRAY, 2, 0, 2, 2, 1))
                 End If
             End If
