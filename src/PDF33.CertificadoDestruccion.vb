@@ -11,7 +11,7 @@ Partial Public Class PDF33
     Private Function GetPdfCertificadoDestruccion(ByVal c As CFDI3_3.Comprobante33) As PdfPTable
         ' One switch controls every cell's border, title rows included: either all four sides or
         ' none.
-        Dim borderSize As Integer = If(Me.PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borderSize As Integer = If(Me.PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim tbl As PdfPTable, tblCertificadoDestruccion As PdfPTable
         ' Container for the sections. Each section goes in as one nested cell, so a missing

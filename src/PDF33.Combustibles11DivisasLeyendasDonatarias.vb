@@ -19,7 +19,7 @@ Partial Public Class PDF33
     Private Function GetPdfConsumoDeCombustibles11(c As CFDI3_3.Comprobante33) As iTextSharp.text.pdf.PdfPTable
         ' The title cells also take their border switch from ComplementosEtiquetas.Bordes. Only
         ' their colours come from ComplementosEtiquetasTitulos.
-        Dim _BorderOption As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim _BorderOption As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' The outer table only holds t1 and t2 as nested cells, so callers receive the whole
         ' section as one table.
@@ -127,7 +127,7 @@ Partial Public Class PDF33
     ''' without a Nothing check, so it must be set.
     ''' </summary>
     Private Function GetPdfDivisas(c As CFDI3_3.Comprobante33) As iTextSharp.text.pdf.PdfPTable
-        Dim _BorderOption As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim _BorderOption As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' 100 + 472 = 572, the full table width, giving one label/value pair per row.
         Dim _pdfDivisas = NewPdfTable(572.0F, New Single() {100, 472}, 0.0F, 0.0F, False)
@@ -150,7 +150,7 @@ Partial Public Class PDF33
     ''' header.
     ''' </summary>
     Private Function GetPdfLeyendasFiscales(c As CFDI3_3.Comprobante33) As iTextSharp.text.pdf.PdfPTable
-        Dim _BorderOption As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim _BorderOption As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' 190 + 190 + 192 = 572, the full table width.
         Dim _pdfLeyendasFiscales = NewPdfTable(572.0F, New Single() {190.0F, 190.0F, 192.0F}, 0.0F, 0.0F, False)
@@ -184,7 +184,7 @@ Partial Public Class PDF33
     ''' without a Nothing check, so it must be set.
     ''' </summary>
     Private Function GetPdfDonatarias(c As CFDI3_3.Comprobante33) As iTextSharp.text.pdf.PdfPTable
-        Dim _BorderOption As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim _BorderOption As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim _pdfDonatarias = NewPdfTable(572.0F, New Single() {100, 472}, 0.0F, 0.0F, False)
         With _pdfDonatarias

@@ -29,7 +29,7 @@ Partial Public Class PDF33
         Dim tb As PdfPTable = NewPdfTable(572, {572}, 0, 0, False)
         ' One border setting, taken from the layout, applies to every labelled cell in the
         ' section.
-        Dim cellBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim cellBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         'Datos Comercio Exterior
         'into Headertable

@@ -14,7 +14,7 @@ Partial Public Class PDF33
     Private Function GetPdfConsumoDeCombustibles(c As CFDI3_3.Comprobante33) As PdfPTable
         ' One layout setting switches the borders of every cell in this section, all sides or
         ' none.
-        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim T33 As PdfPTable = NewPdfTable(572, Nothing, 0, 0, False)
         ' 100 + 472 = 572, one label column and one value column.
         Dim tEncabezado As PdfPTable = NewPdfTable(572, {100, 472}, 0, 0, False)

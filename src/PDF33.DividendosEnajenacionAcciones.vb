@@ -12,7 +12,7 @@ Partial Public Class PDF33
     Private Function GetPdfDividendos(ByVal c As Retenciones1) As PdfPTable
 
         ' Borders apply only when the layout enables them; 0 draws label cells with no border.
-        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' Column widths 150 + 472 add up to the total width of 572, so the label column takes
         ' about a quarter of the row.
         Dim iTable As PdfPTable = NewPdfTable(572, New Single() {150, 472}, 0, 0, False)
@@ -109,7 +109,7 @@ Partial Public Class PDF33
     ''' </summary>
     Private Function GetPdfEnajenaciondeAcciones(ByVal c As Retenciones1) As PdfPTable
 
-        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim iTable As PdfPTable = NewPdfTable(572, New Single() {150, 472}, 0, 0, False)
 
         With iTable

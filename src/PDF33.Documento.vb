@@ -11,7 +11,7 @@ Partial Public Class PDF33
         Dim OneLine = True
         ' Margins are left 20, right 20, top 20 and bottom 50 points. The usable width of 612 - 40
         ' = 572 points matches the 572-point table widths.
-        Dim page As New Document(PageSize.LETTER, 20.0F, 20.0F, 20.0F, 50.0F)
+        Dim page As New Document(PageSize.LETTER, LEFT_MARGIN, RIGHT_MARGIN, TOP_MARGIN, BOTTOM_MARGIN)
         Dim ComplementosHeight As Single = 0.0F
 
         If Me.UseCurrencySymbol Then
@@ -347,7 +347,7 @@ Partial Public Class PDF33
                         ' The loop runs from 0 to Z inclusive, so it adds Z+1 empty rows. With avP
                         ' = 100 and rH = 9, Z is 11 and 12 rows are added.
                         For n As Integer = 0 To CInt(Z)
-                            AddEmptyConcepto(TblConceptos, If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, 0))
+                            AddEmptyConcepto(TblConceptos, If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, NOBORDERS))
                         Next
                     End If
                     page.Add(TblConceptos)
@@ -401,7 +401,7 @@ Partial Public Class PDF33
         End With
         ' The title row follows the layout's border setting. The UUID rows below always draw a
         ' full box.
-        Dim BorderValue As Integer = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, 0)
+        Dim BorderValue As Integer = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, NOBORDERS)
         Dim tr As DBCatalogos.c_TipoRelacion = DBCatalogos.GetTipoRelacion(c.CfdiRelacionados.TipoRelacion)
         ' tr.Descripcion is trimmed before being placed between the key and the closing
         ' parenthesis.
@@ -425,7 +425,7 @@ Partial Public Class PDF33
     ''' Tables are added in the order they are built.
     ''' </summary>
     Public Function GetPdfFromRetencion(ByVal r As Retenciones1) As Byte()
-        Dim page As New Document(PageSize.LETTER, 20.0F, 20.0F, 20.0F, 50.0F)
+        Dim page As New Document(PageSize.LETTER, LEFT_MARGIN, RIGHT_MARGIN, TOP_MARGIN, BOTTOM_MARGIN)
         Dim ComplementosHeight As Single = 0.0F
         ' Retention amounts always use "$", whatever UseCurrencySymbol holds.
         CurrencySymbol = "$"

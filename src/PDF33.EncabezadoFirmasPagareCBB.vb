@@ -78,7 +78,7 @@ Partial Public Class PDF33
     ''' Bold title and one line per non-empty value, in the section's colours.
     ''' </summary>
     Private Function DatosTabla(ByVal s As SectionLayout, ByVal ancho As Single, ByVal titulo As String, ByVal ParamArray lineas() As String) As PdfPTable
-        Dim b As Integer = If(s.Bordes, ALLBORDERS, 0)
+        Dim b As Integer = If(s.Bordes, ALLBORDERS, NOBORDERS)
         Dim t As PdfPTable = NewPdfTable(ancho)
         t.AddCell(TextCell(titulo, ALIGN_LEFT, 7, 1, s.ColorNegrita, s.ColorFondo, b, 1, s.ColorBorde, 2, 0, 2, 2, 1))
         For Each l In lineas
@@ -124,7 +124,7 @@ Partial Public Class PDF33
     ''' string of the stamp. Sets TblCBBHeight.
     ''' </summary>
     Private Function GetPdfCBB(ByVal c As Object) As PdfPTable
-        Dim bordered As Integer = If(PDFLayout.Cabecera.Bordes, ALLBORDERS, 0)
+        Dim bordered As Integer = If(PDFLayout.Cabecera.Bordes, ALLBORDERS, NOBORDERS)
         Dim derecha As Boolean = (PDFLayout.CBB.AlineacionElementoPrincipal = SectionLayout.OrientacionElemento.DERECHA)
         Dim mtct As PdfPTable = NewPdfTable(572, If(derecha, New Single() {452, 120}, New Single() {120, 452}), 7)
         Dim tfd As Object = If(c.Complemento Is Nothing, Nothing, c.Complemento.TimbreFiscalDigital)

@@ -20,7 +20,7 @@ Partial Public Class PDF33
         ' The border setting from ComplementosEtiquetas also applies to the title cells, which
         ' otherwise take their colours from ComplementosEtiquetasTitulos. When Bordes is False,
         ' every cell gets 0.
-        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
 
         'Estado de cuenta combustible
         Dim osct As PdfPTable = NewPdfTable(572)

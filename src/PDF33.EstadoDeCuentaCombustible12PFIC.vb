@@ -12,7 +12,7 @@ Partial Public Class PDF33
     ''' </summary>
     Private Function GetPdfEstadoDeCuentaCombustible12(ByVal c As Comprobante33) As PdfPTable
         ' With Bordes off, every cell here is drawn with no border at all.
-        Dim border = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim border = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim t1 = NewPdfTable(572)
         Dim t2 As PdfPTable
         With t1
@@ -136,7 +136,7 @@ Partial Public Class PDF33
     ''' the complement is present, one row of values. 190 + 190 + 192 = 572.
     ''' </summary>
     Private Function GetPdfPFIC(ByVal c As Comprobante33) As PdfPTable
-        Dim border = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim border = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim t1 = NewPdfTable(572, {190, 190, 192})
         With t1
             .AddCell(TextCell(IIf(Lang = LangSel.SPA, "PERSONA FÍSICA INTEGRANTE DE COORDINADO", "INDIVIDUAL COORDINATED MEMBER"), 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, border, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))

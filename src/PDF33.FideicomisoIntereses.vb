@@ -12,7 +12,7 @@ Partial Public Class PDF33
     Private Function GetPdfFideicomisonoempresarial(ByVal c As Retenciones1) As iTextSharp.text.pdf.PdfPTable
         ' One border setting for the whole section. Title cells take it from
         ' ComplementosEtiquetas.Bordes as well, not from the title layout.
-        Dim cb = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0) ' Colocar bordes
+        Dim cb = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS) ' Colocar bordes
         ' Outer container holding three stacked sub-tables: income, deductions, withholdings. They
         ' print in the order they are added.
         Dim aTable As iTextSharp.text.pdf.PdfPTable = NewPdfTable(572.0F, Nothing, 0.0F, 0.0F, False)
@@ -113,7 +113,7 @@ Partial Public Class PDF33
     ''' label/value row per non-empty field.
     ''' </summary>
     Private Function GetPdfIntereses(ByVal c As Retenciones1) As iTextSharp.text.pdf.PdfPTable
-        Dim cb = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0) ' Colocar bordes
+        Dim cb = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS) ' Colocar bordes
         ' Unlike the trust section, the rows go straight into this table instead of into nested
         ' sub-tables.
         Dim aTable As iTextSharp.text.pdf.PdfPTable = NewPdfTable(572.0F, New Single() {100, 472}, 0.0F, 0.0F, False)

@@ -16,7 +16,7 @@ Partial Public Class PDF33
     Private Function GetPdfInteresesHipotecarios(ByVal c As CFDRetenciones10.Retenciones1) As PdfPTable
         ' One flag sets the border mask for the whole section, title row included. The title style
         ' only supplies its colours.
-        Dim wBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim wBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' The column widths add up to the 572 total width (200 + 372 = 572). Keep that sum when
         ' resizing either column. Each section uses its own label/value split.
         Dim wTable As PdfPTable = NewPdfTable(572, New Single() {200, 372}, 0, 0, False)
@@ -70,7 +70,7 @@ Partial Public Class PDF33
     ''' both rows always appear.
     ''' </summary>
     Private Function GetPdfOperacionesconderivados(ByVal c As CFDRetenciones10.Retenciones1) As PdfPTable
-        Dim wBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim wBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' 172 + 400 = 572, the table's total width.
         Dim wTable As PdfPTable = NewPdfTable(572, New Single() {172, 400}, 0, 0, False)
         With wTable
@@ -90,7 +90,7 @@ Partial Public Class PDF33
     ''' complement is present. The amounts are written unconditionally.
     ''' </summary>
     Private Function GetPdfPremios(ByVal c As CFDRetenciones10.Retenciones1) As PdfPTable
-        Dim wBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim wBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' 120 + 452 = 572, the table's total width.
         Dim wTable As PdfPTable = NewPdfTable(572, New Single() {120, 452}, 0, 0, False)
         With wTable
@@ -116,7 +116,7 @@ Partial Public Class PDF33
     ''' when that complement is present. Each row is optional, as in the mortgage section.
     ''' </summary>
     Private Function GetPdfSectorFinanciero(ByVal c As CFDRetenciones10.Retenciones1) As PdfPTable
-        Dim wBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim wBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' 100 + 472 = 572, the table's total width.
         Dim wTable As PdfPTable = NewPdfTable(572, New Single() {100, 472}, 0, 0, False)
         With wTable

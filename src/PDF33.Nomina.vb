@@ -17,7 +17,7 @@ Partial Public Class PDF33
         Dim TableRowCount As Integer = 0
         ' Every label and value cell uses these borders, so the layout setting turns all grid
         ' lines on or off at once. Footer and gutter cells pass 0 and stay borderless.
-        Dim LineBorders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim LineBorders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim tbNom As PdfPTable = NewPdfTable(572, New Single() {572}, 0, 0, False)
         Dim nNom As Integer = 0

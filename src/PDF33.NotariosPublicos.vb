@@ -17,7 +17,7 @@ Partial Public Class PDF33
     Private Function GetPdfNotariosPublicos(ByVal c As Comprobante33) As PdfPTable
         ' Border mask shared by every cell in this block. It is all borders when the complement
         ' labels are configured with borders, otherwise no borders.
-        Dim bordes As Int32 = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes As Int32 = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' The master table has a single 572-wide column, so each section table added below takes
         ' one full-width row. Every section table is also built 572 wide, and its column widths
         ' must sum to that: 100+100+100+272, 114*4+116, 72+500 and 190+192+190 are all 572.

@@ -10,7 +10,7 @@ Partial Public Class PDF33
     Private Function GetPdfObrasArteAntiguedades(c As CFDI3_3.Comprobante33) As PdfPTable
         ' The border is either all four sides or none, depending on the Bordes setting for
         ' add-on labels. One value is shared by the title and every row.
-        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' The label and value widths, 150 + 422, equal the 572 passed first.
         Dim tbl As PdfPTable = NewPdfTable(572, {150, 422}, 0, 0, False)
         With tbl
@@ -79,7 +79,7 @@ Partial Public Class PDF33
     ''' that add-on is present.
     ''' </summary>
     Private Function GetPdfTuristaPasajeroExtranjero(c As CFDI3_3.Comprobante33) As PdfPTable
-        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' The label and value widths, 100 + 472, equal the 572 passed first.
         Dim tbl As PdfPTable = NewPdfTable(572, {100, 472}, 0, 0, False)
         With tbl
@@ -136,7 +136,7 @@ Partial Public Class PDF33
     ''' ensure that add-on is present.
     ''' </summary>
     Private Function GetPdfArrendamientoEnFideicomiso(c As Retenciones1) As PdfPTable
-        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim tbl As PdfPTable = NewPdfTable(572, {150, 422}, 0, 0, False)
         With tbl
             ' The title spans every column. Each field below must add exactly one label cell

@@ -23,7 +23,7 @@ Partial Public Class PDF33
         Dim m As Integer = 0
         ' Cell borders are all-or-nothing, decided once by the layout flag for every cell in
         ' this section.
-        Dim xConBorde As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim xConBorde As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim MyTable As PdfPTable
         Dim MyPrimaryTable1 As PdfPTable
 

@@ -20,7 +20,7 @@ Partial Public Class PDF33
         ' The layout switch chooses between the full box (15) and no border at all (0). Every cell
         ' in this section, including the title, uses this value, so the whole block turns borders
         ' on or off together.
-        Dim bordes = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' The column widths 100 + 472 add up to the 572 table width. Cells fill left to right, two
         ' per row.
@@ -82,7 +82,7 @@ Partial Public Class PDF33
     ''' </summary>
     Private Function GetPdfPagoEnEspecie(c As CFDI3_3.Comprobante33) As PdfPTable
 
-        Dim bordes = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim headerTable = NewPdfTable(572, {100, 472}, 0, 0, False)
         With headerTable
@@ -128,7 +128,7 @@ Partial Public Class PDF33
     ''' details come first, then the customs records, each added as a single cell of the container.
     ''' </summary>
     Private Function GetPdfVehiculoUsado(c As CFDI3_3.Comprobante33) As PdfPTable
-        Dim bordes = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim tableContainer = NewPdfTable(572, Nothing, 0, 0, False)
         With tableContainer

@@ -18,7 +18,7 @@ Partial Public Class PDF33
     Private Function GetPdfPlanesDeRetiro(c As Retenciones1) As PdfPTable
         ' Borders are all-or-nothing for the whole section, driven by one layout flag. The title
         ' row and every label and value cell share this value.
-        Dim borde As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borde As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' Column widths 172 + 400 add up to the 572 total width. The first column holds labels and
         ' the second holds values.
@@ -164,7 +164,7 @@ Partial Public Class PDF33
     ''' </summary>
     Private Function GetPdfPagosaextranjeros(c As Retenciones1) As PdfPTable
 
-        Dim borde As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borde As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' Column widths 200 + 372 = 572, the same total width as the retirement-plans table, with
         ' a wider label column for the longer beneficiary labels.

@@ -14,7 +14,7 @@ Partial Public Class PDF33
     ''' </summary>
     Private Function GetPdfRenovacionYSustitucionVehiculos(c As Comprobante33) As PdfPTable
         ' Borders go on all sides when the layout flag is on; 0 means no border.
-        Dim vbord = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim vbord = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' Total width in points. Both column sets add up to it: 100 + 472 and 100 + 236 + 236.
         Dim Large = 572

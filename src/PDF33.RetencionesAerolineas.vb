@@ -22,7 +22,7 @@ Partial Public Class PDF33
 
         ' The layout setting switches the borders of every cell in this section between all
         ' four sides and none.
-        Dim B As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim B As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
 
         Dim t As PdfPTable = NewPdfTable(572, Nothing, 7, 0, False)
         With t
@@ -130,7 +130,7 @@ Partial Public Class PDF33
     ''' </summary>
     Private Function GetPdfAerolineas(c As CFDI3_3.Comprobante33) As PdfPTable
 
-        Dim B As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim B As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
 
         Dim t As PdfPTable = NewPdfTable(572, Nothing, 0, 0, False)
         With t

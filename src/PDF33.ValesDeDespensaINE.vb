@@ -12,7 +12,7 @@ Partial Public Class PDF33
     ''' </summary>
     Private Function GetPdfValesDeDespensa(c33 As Comprobante33) As PdfPTable
         ' The Bordes setting switches all cell borders in this section on or off together.
-        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' This outer table stacks the header grid and the concepts grid vertically at the same
         ' 572-point width.
         Dim pt2 As PdfPTable = NewPdfTable(100 * 5.72!, Nothing, 0, 0, False)
@@ -132,7 +132,7 @@ Partial Public Class PDF33
     ''' its accounting ids stacked in one cell.
     ''' </summary>
     Private Function GetPdfINE(c33 As Comprobante33) As PdfPTable
-        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim pt2 As PdfPTable = NewPdfTable(100 * 5.72!, Nothing, 0, 0, False)
         With pt2
             ' 100 + 472 = 572. The narrow column holds labels and the wide one holds values.

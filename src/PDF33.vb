@@ -297,7 +297,7 @@ Partial Public Class PDF33
             .SetWidths(New Integer() {100, 186, 100, 186})
         End With
 
-        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, 0)
+        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim etiquetasPersonalizadasDef As List(Of CFDI3_3.EtiquetaPersonalizada) = Nothing
         If c.GetType() = GetType(CFDI3_3.Comprobante33) Then

@@ -17,7 +17,7 @@ Partial Public Class PDF40
 	Private Function GetPdfAerolineas(c As CFDI4_0.Comprobante40) As PdfPTable
 		' A single layout flag switches borders on or off for every label and value cell in this
 		' section.
-		Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, PDF40.ALLBORDERS, 0)
+		Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, PDF40.ALLBORDERS, NOBORDERS)
 
 		Dim ptbAerolineas As PdfPTable = NewPdfTable(572, Nothing, 0, 0, False)
 		With ptbAerolineas
@@ -80,7 +80,7 @@ Partial Public Class PDF40
 	''' are read before any null check, while the vehicle and customs sections check themselves.
 	''' </summary>
 	Private Function GetPdfCertificadoDestruccion(c As CFDI4_0.Comprobante40) As PdfPTable
-		Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, PDF40.ALLBORDERS, 0)
+		Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, PDF40.ALLBORDERS, NOBORDERS)
 
 		Dim ptbCD As PdfPTable = NewPdfTable(572, Nothing, 0, 0, False)
 		With ptbCD

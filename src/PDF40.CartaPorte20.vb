@@ -14,7 +14,7 @@ Partial Public Class PDF40
         ' The value is ALLBORDERS when the layout asks for borders, and 0 otherwise. The same
         ' value goes to title cells and field cells, so this one setting controls the borders of
         ' the whole complement.
-        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' Each section is added to this table as a nested-table cell. The order of the .AddCell
         ' calls on _tableBase is therefore the order in the PDF: header, then locations with their
         ' addresses, goods and the transport modes, and finally the transport parties.

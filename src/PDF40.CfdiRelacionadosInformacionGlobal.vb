@@ -28,7 +28,7 @@ Partial Public Class PDF40
 
         Dim Border As Integer
         ' Only title rows follow the layout border setting; UUID cells always get all four sides.
-        Border = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, 0)
+        Border = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, NOBORDERS)
 
         For Each ci As CfdiRelacionados In c.CfdiRelacionados
             ' Groups without UUIDs are skipped entirely, so no title row is printed for them.
@@ -69,7 +69,7 @@ Partial Public Class PDF40
         End With
 
         Dim Border As Integer
-        Border = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, 0)
+        Border = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim titulo As String = IIf(Lang = LangSel.SPA, "INFORMACION GLOBAL", "GLOBAL INFORMATION: ")
         Tabla.AddCell(TextCell(IIf(Lang = LangSel.SPA, "INFORMACION GLOBAL", "GLOBAL INFORMATION"), 1, 7, 1, PDFLayout.ConceptosTitulos.ColorNegrita, PDFLayout.ConceptosTitulos.ColorFondo, Border, 1, PDFLayout.Conceptos.ColorBorde, 2, 0, 2, 2, Tabla.NumberOfColumns))
@@ -125,7 +125,7 @@ Partial Public Class PDF40
         End With
 
         Dim Border As Integer
-        Border = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, 0)
+        Border = If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim title As String = IIf(Lang = LangSel.SPA, "CFDI RELACIONADO", "RELATED CFDI'S")
         Tabla.AddCell(TextCell(title, 1, 7, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, Border, 1, PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, 2, 0, 2, 2, Tabla.NumberOfColumns))

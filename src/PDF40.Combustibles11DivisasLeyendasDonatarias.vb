@@ -29,7 +29,7 @@ Partial Public Class PDF40
     Private Function GetPdfConsumoDeCombustibles11(ByVal c As CFDI4_0.Comprobante40) As PdfPTable
 
         ' Preparar informacion de format de presentacion
-        Dim Bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim Bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
 
         ' Single-column container, so each nested table added below takes a full row. The masters
         ' table goes first, then the concepts table.
@@ -155,7 +155,7 @@ Partial Public Class PDF40
 
         ' Divisas section: a title row plus one label/value row for tipoOperacion. It reads
         ' c.Complemento.Divisas without a null check, so the complement must be present.
-        Dim Bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim Bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
         ' Column widths 100 + 472 = 572, the full width used by every section here.
         Dim Tabla As PdfPTable = NewPdfTable(572, {100, 472})
 
@@ -177,7 +177,7 @@ Partial Public Class PDF40
     Private Function GetPdfLeyendasFiscales(ByVal c As CFDI4_0.Comprobante40) As PdfPTable
 
         ' Preparar informacion de format de presentacion
-        Dim Bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim Bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
 
         ' Tabla principal 
         Dim Tabla As PdfPTable = NewPdfTable(572, {190, 190, 192})
@@ -212,7 +212,7 @@ Partial Public Class PDF40
     ''' </summary>
     Private Function GetPdfDonatarias(ByVal c As CFDI4_0.Comprobante40) As PdfPTable
 
-        Dim Bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim Bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
         Dim Tabla As PdfPTable = NewPdfTable(572, {100, 472})
 
         Tabla.AddCell(TextCell(IIf(Lang = LangSel.SPA, "DONATARIAS", "DONATIONS"), Color:=PDFLayout.ComplementosEtiquetasTitulos.ColorNegrita, BackColor:=PDFLayout.ComplementosEtiquetasTitulos.ColorFondo, Padding:=2, Align:=Element.ALIGN_CENTER, Bold:=1, FontSize:=7, colspan:=Tabla.NumberOfColumns, BorderColor:=PDFLayout.ComplementosEtiquetasTitulos.ColorBorde, PaddingTop:=2, Border:=Bordes))

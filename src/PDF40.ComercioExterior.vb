@@ -25,7 +25,7 @@ Partial Public Class PDF40
 
         ' Applied to every label and value cell: all borders when the layout option is on, none
         ' otherwise.
-        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim bordes As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' Columns alternate label and value, 100 + 186 twice = 572, so two pairs fit on each row.
         Dim t2 = NewPdfTable(572, {100, 186, 100, 186}, 7, 0, False)
         With t2

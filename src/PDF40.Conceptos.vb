@@ -54,7 +54,7 @@ Partial Public Class PDF40
 
             ' A border value of 0 turns cell borders off. Otherwise every cell gets all borders in
             ' the layout's border colour.
-            Dim pdt_BorderAll As Integer = If(PDFLayout.Conceptos.Bordes, ALLBORDERS, 0)
+            Dim pdt_BorderAll As Integer = If(PDFLayout.Conceptos.Bordes, ALLBORDERS, NOBORDERS)
 
             .AddCell(TextCell(IIf(Lang = LangSel.SPA, "CONCEPTOS", "CONCEPTS"), 1, 7, 1, PDFLayout.ConceptosTitulos.ColorNegrita, PDFLayout.ConceptosTitulos.ColorFondo, pdt_BorderAll, 1, PDFLayout.Conceptos.ColorBorde, 2, 0, 2, 2, .NumberOfColumns))
 

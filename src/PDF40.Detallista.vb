@@ -16,7 +16,7 @@ Partial Public Class PDF40
         ' A single layout flag decides the borders of every label, title and value cell in this
         ' section. ALLBORDERS when it is set, no border otherwise. Border colours still come from
         ' the ComplementosEtiquetas and ComplementosEtiquetasTitulos styles.
-        Dim cellBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim cellBorder As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' The outer container. Each section table below is added to it as one cell, so sections
         ' print in the order of the AddCell calls in this method. Moving a block changes where it
         ' appears on the page.

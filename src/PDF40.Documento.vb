@@ -57,7 +57,7 @@ Partial Public Class PDF40
     Private Function GetPdfCBB(ByVal c As Object) As PdfPTable
 
         ' Signature boxes follow the header's border setting, so both sections look the same.
-        Dim bordered As Integer = If(PDFLayout.Cabecera.Bordes, ALLBORDERS, 0)
+        Dim bordered As Integer = If(PDFLayout.Cabecera.Bordes, ALLBORDERS, NOBORDERS)
         Dim mtct As New PdfPTable(2)
         With mtct
             .TotalWidth = 572      'Fix the pdf table width to 572
@@ -188,7 +188,7 @@ Partial Public Class PDF40
         '====================================================================================
 
         '-- Document page:  612 * 792
-        Dim doc As New Document(PageSize.LETTER, 20, 20, 20, 50)
+        Dim doc As New Document(PageSize.LETTER, LEFT_MARGIN, RIGHT_MARGIN, TOP_MARGIN, BOTTOM_MARGIN)
         Dim sizeLegendas As Single = 0
         '====================================================================================
         If UseCurrencySymbol Then
@@ -566,7 +566,7 @@ Partial Public Class PDF40
                         ' adds dif \ 9 + 1 rows: 102 \ 9 = 11 gives 12 rows. Any dif from 0.x to
                         ' 8.x still adds one row.
                         For ii As Integer = 0 To CInt(dif \ h)
-                            AddEmptyConcepto(TblConceptos, If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, 0))
+                            AddEmptyConcepto(TblConceptos, If(PDFLayout.ComplementosEtiquetasTitulos.Bordes, ALLBORDERS, NOBORDERS))
                         Next
                     End If
                     doc.Add(TblConceptos)

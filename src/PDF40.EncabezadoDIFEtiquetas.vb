@@ -262,7 +262,7 @@ Partial Public Class PDF40
             .SetWidths(New Integer() {100, 186, 100, 186})
         End With
 
-        Dim ComplementosEtiquetasTitulosAllBorder As Integer = If(Me.PDFLayout.ComplementosEtiquetasTitulos.Bordes, PDF40.ALLBORDERS, 0)
+        Dim ComplementosEtiquetasTitulosAllBorder As Integer = If(Me.PDFLayout.ComplementosEtiquetasTitulos.Bordes, PDF40.ALLBORDERS, NOBORDERS)
 
         Dim EtiquetasPersonalizadas As List(Of EtiquetaPersonalizada) = Nothing
         If c.GetType() Is GetType(Comprobante40) Then

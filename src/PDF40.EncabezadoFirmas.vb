@@ -65,7 +65,7 @@ Partial Public Class PDF40
     ''' Título en negritas y una línea por dato no vacío, con los colores de la sección.
     ''' </summary>
     Private Function DatosTabla(ByVal s As SectionLayout, ByVal ancho As Single, ByVal titulo As String, ByVal ParamArray lineas() As String) As PdfPTable
-        Dim b As Integer = If(s.Bordes, ALLBORDERS, 0)
+        Dim b As Integer = If(s.Bordes, ALLBORDERS, NOBORDERS)
         Dim t As PdfPTable = NewPdfTable(ancho)
         t.AddCell(TextCell(titulo, ALIGN_LEFT, 7, 1, s.ColorNegrita, s.ColorFondo, b, 1, s.ColorBorde, 2, 0, 2, 2, 1))
         For Each l In lineas

@@ -15,7 +15,7 @@ Partial Public Class PDF40
     Private Function GetPdfEstadoDeCuentaCombustible12(ByVal c As Comprobante40) As PdfPTable
 
         ' Borders are drawn only when the layout asks for them. 0 means no border on any side.
-        Dim wlBorderAll As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim wlBorderAll As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         'Tabla General
         Dim newTable As PdfPTable = NewPdfTable(PTWID, Nothing, 0, 0, False)
@@ -184,7 +184,7 @@ Partial Public Class PDF40
     Private Function GetPdfPFIC(ByVal c As Comprobante40) As PdfPTable
 
         ' Same border rule as the fuel statement section.
-        Dim wlBorderAll As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim wlBorderAll As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' Three columns of 190 + 190 + 192 = 572, one per field: vehicle key, plate and RFC.
         Dim newTable As PdfPTable = NewPdfTable(PTWID, New Single() {190, 190, 192}, 0, 0, False)

@@ -18,7 +18,7 @@ Partial Public Class PDF40
         ' One switch controls every cell border in this section. The value is ALLBORDERS when the
         ' layout asks for bordes, and 0 otherwise.
         bordes = If(PDFLayout.ComplementosEtiquetas.Bordes = True,
-           ALLBORDERS, 0)
+           ALLBORDERS, NOBORDERS)
 
         'Hacemos una tabla como contenedor
         Dim table As PdfPTable = NewPdfTable(572, Nothing, 0, 0, False)

@@ -11,7 +11,7 @@ Partial Public Class PDF40
 
         ' 15 is the iTextSharp value for all four sides. Title, header and data cells get full
         ' borders only when the layout asks for them.
-        Dim addBorder = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim addBorder = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' 284 + 4 + 284 = 572. Each branch below must add exactly the cells for its columns, so
         ' the row completes and transfers stay in the third column.
         Dim t0 = NewPdfTable(572, New Single() {284, 4, 284}, , , False)

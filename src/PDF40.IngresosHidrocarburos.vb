@@ -7,7 +7,7 @@ Partial Public Class PDF40
 
     Private Function GetPdfIngresosHidrocarburos(ByVal c As Comprobante40) As PdfPTable
         ' Cell borders appear only when the layout turns them on for complements; 0 draws none.
-        Dim borde As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borde As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' Both sub-tables share the 572 width, so their outer edges line up.
         Dim table As PdfPTable = NewPdfTable(572)

@@ -13,7 +13,7 @@ Partial Public Class PDF40
     Private Function GetPdfNotariosPublicos(ByVal c As Comprobante40) As PdfPTable
         ' Every cell in every section uses this one border setting: all borders when the label
         ' layout asks for them, none otherwise.
-        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         'Tabla general 
         Dim t1 As PdfPTable = NewPdfTable(572, New Single() {572}, 7, 0, False)
 

@@ -13,7 +13,7 @@ Partial Public Class PDF40
 
         'ArtesPlásticas
 
-        Dim tamCeldaFrontera As Integer = If(Me.PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim tamCeldaFrontera As Integer = If(Me.PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' The column widths 150 + 422 add up to the 572 table width, so the label column takes
         ' about a quarter of the row.
@@ -108,7 +108,7 @@ Partial Public Class PDF40
 
         'TuristaPasajeroExtranjero
 
-        Dim tamCeldaFrontera As Integer = If(Me.PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim tamCeldaFrontera As Integer = If(Me.PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         ' 100 + 472 = 572 gives the values a wider column than the artworks table, since this
         ' section has shorter labels.

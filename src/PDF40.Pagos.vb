@@ -24,7 +24,7 @@ Partial Public Class PDF40
         Dim k As Integer = 0
         ' One border setting from the labels layout drives every label and value cell in the
         ' section; the spacer cells between the tax halves always use no border.
-        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim border As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         ' With SplitLate off, iTextSharp splits a row that does not fit at the bottom of a page
         ' rather than moving it whole to the next page. Each nested block here is a single row, so
         ' a long payment or document block may break across pages.

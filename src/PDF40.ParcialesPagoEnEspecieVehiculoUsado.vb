@@ -18,7 +18,7 @@ Partial Public Class PDF40
     Private Function GetPdfParcialesConstruccion(c As CFDI4_0.Comprobante40) As PdfPTable
         ' One border setting applies to every cell in the table: all four sides when Bordes is
         ' set, none otherwise.
-        Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
         ' The column widths 100 + 472 add up to the full 572 table width. The narrow column holds
         ' labels and the wide one holds values.
         Dim t As PdfPTable = NewPdfTable(572, New Single() {100, 472}, 0, 0, False)
@@ -93,7 +93,7 @@ Partial Public Class PDF40
     ''' supplement is present.
     ''' </summary>
     Private Function GetPdfPagoEnEspecie(c As CFDI4_0.Comprobante40) As PdfPTable
-        Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
         Dim t As PdfPTable = NewPdfTable(572, New Single() {100, 472}, 0, 0, False)
 #Region "Pago en Especie"
         With t
@@ -135,7 +135,7 @@ Partial Public Class PDF40
     ''' without a null check, so it must only be called when that supplement is present.
     ''' </summary>
     Private Function GetPdfVehiculoUsado(c As CFDI4_0.Comprobante40) As PdfPTable
-        Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, 0)
+        Dim Borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes = True, ALLBORDERS, NOBORDERS)
         Dim t As PdfPTable = NewPdfTable(572, Nothing, 0, 0, False)
 
         With t

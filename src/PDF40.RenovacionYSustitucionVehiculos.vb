@@ -11,7 +11,7 @@ Partial Public Class PDF40
     Private Function GetPdfRenovacionYSustitucionVehiculos(c As Comprobante40) As iTextSharp.text.pdf.PdfPTable
         ' Every side of a cell gets a border only when the complement label layout enables
         ' borders; otherwise cells get none.
-        Dim allb As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim allb As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim TBL As iTextSharp.text.pdf.PdfPTable = NewPdfTable(572, Nothing, 0, 0, False)
 
         '1500 TIPO DE DECRETO

@@ -13,7 +13,7 @@ Partial Public Class PDF40
     Private Function GetPdfValesDeDespensa(c As CFDI4_0.Comprobante40) As PdfPTable
         ' One layout flag switches borders for every cell, titles included, to either all four
         ' edges or none.
-        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
 
         Dim NestedPT As PdfPTable = NewPdfTable(572.0F, Nothing, 0.0F, 0.0F, False)
         With NestedPT
@@ -145,7 +145,7 @@ Partial Public Class PDF40
     ''' table. c.Complemento.INE is read without a null check, so it must be set.
     ''' </summary>
     Private Function GetPdfINE(c As CFDI4_0.Comprobante40) As PdfPTable
-        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, 0)
+        Dim borders As Integer = If(PDFLayout.ComplementosEtiquetas.Bordes, ALLBORDERS, NOBORDERS)
         Dim NestedPT As PdfPTable = NewPdfTable(572.0F, Nothing, 0.0F, 0.0F, False)
         With NestedPT
 
