@@ -446,7 +446,7 @@ Partial Public Class PDF33
                 End If
                 If Not ic.alternatePartyIdentification Is Nothing Then
                     If Not Utilities.CStr2(ic.alternatePartyIdentification.type, "") = "" Then
-                        t522.AddCell(TextCell(CStr(ic.alternatePartyIdentification.type.ToString()), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                        t522.AddCell(TextCell(ic.alternatePartyIdentification.type.ToString(), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     Else
                         .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                     End If
@@ -848,7 +848,7 @@ Partial Public Class PDF33
                                 .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
                             If Not Utilities.CStr2(l.tradeItemDescriptionInformation.language, "") = "" Then
-                                .AddCell(TextCell(CStr(l.tradeItemDescriptionInformation.language.ToString()), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
+                                .AddCell(TextCell(l.tradeItemDescriptionInformation.language.ToString(), iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             Else
                                 .AddCell(TextCell(" ", iTextSharp.text.Element.ALIGN_LEFT, 7, iTextSharp.text.Font.NORMAL, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, brdr, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2, 0, 2, 2, 1))
                             End If
