@@ -91,21 +91,19 @@ Partial Public Class PDF33
                             ' A concept whose Determinados is missing or empty adds an empty cell
                             ' for that column.
                             If oCon.Determinados IsNot Nothing AndAlso oCon.Determinados.Count > 0 Then
-                                If oCon.Determinados.Count > 0 Then
-                                    ' All Determinados entries of one concept go into a single
-                                    ' cell as one multiline string. Each entry adds a "Details:"
-                                    ' heading, then the tax, the rate or fee and the amount, each
-                                    ' on its own line indented by two spaces.
-                                    Dim strDetalle As New StringBuilder
-                                    For Each det In oCon.Determinados
-                                        If strDetalle.Length > 0 Then strDetalle.AppendLine()
-                                        strDetalle.Append(IIf(Lang = LangSel.SPA, "Detalles:", "Details:"))
-                                        strDetalle.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Impuesto = ", "Tax = ")).Append(det.impuesto.ToString)
-                                        strDetalle.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Tasa o cuota = ", "Rate or fee = ")).Append(det.tasaOCuota)
-                                        strDetalle.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Importe = ", "Amount = ")).Append(Dec2Str(det.importe, DecimalDigits, CurrencySymbol, False))
-                                    Next
-                                    .AddCell(TextCell(strDetalle.ToString, 0, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
-                                End If
+                                ' All Determinados entries of one concept go into a single
+                                ' cell as one multiline string. Each entry adds a "Details:"
+                                ' heading, then the tax, the rate or fee and the amount, each
+                                ' on its own line indented by two spaces.
+                                Dim strDetalle As New StringBuilder
+                                For Each det In oCon.Determinados
+                                    If strDetalle.Length > 0 Then strDetalle.AppendLine()
+                                    strDetalle.Append(IIf(Lang = LangSel.SPA, "Detalles:", "Details:"))
+                                    strDetalle.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Impuesto = ", "Tax = ")).Append(det.impuesto.ToString)
+                                    strDetalle.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Tasa o cuota = ", "Rate or fee = ")).Append(det.tasaOCuota)
+                                    strDetalle.AppendLine.Append("  ").Append(IIf(Lang = LangSel.SPA, "Importe = ", "Amount = ")).Append(Dec2Str(det.importe, DecimalDigits, CurrencySymbol, False))
+                                Next
+                                .AddCell(TextCell(strDetalle.ToString, 0, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                             Else
                                 .AddCell(TextCell("", 0, 7.0F, 0, PDFLayout.ComplementosEtiquetas.ColorNormal, PDFLayout.ComplementosEtiquetas.ColorFondo, _BorderOption, 1, PDFLayout.ComplementosEtiquetas.ColorBorde, 2.0F, 0.0F, 2.0F, 2.0F, 1))
                             End If

@@ -218,25 +218,23 @@ Partial Public Class PDF33
                             ' When Traslados is Nothing or empty, the fourth column shows the concept's
                             ' Importe instead of a tax breakdown.
                             If cecc.Traslados IsNot Nothing AndAlso cecc.Traslados.Count > 0 Then
-                                If cecc.Traslados.Count > 0 Then
-                                    Dim sb As New StringBuilder
-                                    For Each ccet As CFDI3_3.EstadoDeCuentaCombustibleConceptoEstadoDeCuentaCombustibleTraslado In cecc.Traslados
-                                        ' The "Taxes:" heading is appended inside the loop, so it
-                                        ' appears once for each transfer. For example, two
-                                        ' transfers produce two headings, each followed by its own
-                                        ' tax line.
-                                        sb.Append(IIf(Lang = LangSel.SPA, "Impuestos:", "Taxes:")).AppendLine()
-                                        sb.Append("    ").Append(ccet.Impuesto)
-                                        sb.Append(" ").Append(IIf(Lang = LangSel.SPA, "Tasa o Cuota - ", "Rate or Cuota - ")).Append(ccet.TasaoCuota)
-                                        ' Each transfer ends with a line break, so every tax stays
-                                        ' on its own line inside the single TRANSFERS cell.
-                                        sb.Append(" ").Append(IIf(Lang = LangSel.SPA, "Importe - ", "Amount - ")).Append(Dec2Str(ccet.Importe, DecimalDigits, CurrencySymbol)).AppendLine()
-                                    Next
-                                    ' All transfers for one concept go into this one cell, which
-                                    ' fills the fourth column of the concept's row.
-                                    .AddCell(TextCell(sb.ToString(), 0, 7,
-                                                      color:=PDFLayout.ComplementosEtiquetas.ColorNormal, backcolor:=PDFLayout.ComplementosEtiquetas.ColorFondo, BorderWidth:=bordes, BorderColor:=PDFLayout.ComplementosEtiquetas.ColorBorde))
-                                End If
+                                Dim sb As New StringBuilder
+                                For Each ccet As CFDI3_3.EstadoDeCuentaCombustibleConceptoEstadoDeCuentaCombustibleTraslado In cecc.Traslados
+                                    ' The "Taxes:" heading is appended inside the loop, so it
+                                    ' appears once for each transfer. For example, two
+                                    ' transfers produce two headings, each followed by its own
+                                    ' tax line.
+                                    sb.Append(IIf(Lang = LangSel.SPA, "Impuestos:", "Taxes:")).AppendLine()
+                                    sb.Append("    ").Append(ccet.Impuesto)
+                                    sb.Append(" ").Append(IIf(Lang = LangSel.SPA, "Tasa o Cuota - ", "Rate or Cuota - ")).Append(ccet.TasaoCuota)
+                                    ' Each transfer ends with a line break, so every tax stays
+                                    ' on its own line inside the single TRANSFERS cell.
+                                    sb.Append(" ").Append(IIf(Lang = LangSel.SPA, "Importe - ", "Amount - ")).Append(Dec2Str(ccet.Importe, DecimalDigits, CurrencySymbol)).AppendLine()
+                                Next
+                                ' All transfers for one concept go into this one cell, which
+                                ' fills the fourth column of the concept's row.
+                                .AddCell(TextCell(sb.ToString(), 0, 7,
+                                                  color:=PDFLayout.ComplementosEtiquetas.ColorNormal, backcolor:=PDFLayout.ComplementosEtiquetas.ColorFondo, BorderWidth:=bordes, BorderColor:=PDFLayout.ComplementosEtiquetas.ColorBorde))
                             Else
                                 ' The amount is the same Importe already shown in the detail grid,
                                 ' formatted with the currency symbol.
