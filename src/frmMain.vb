@@ -126,10 +126,14 @@ Public Class frmMain
             If (InternetIsAvailable = True) Then
                 Dim request As HttpWebRequest
                 request = WebRequest.Create(url)
-                Using response As HttpWebResponse = request.GetResponse
-                    fechaWeb = CDate2(response.Headers("Last-Modified"))
-                    fechaWeb = fechaWeb.AddMinutes(-fechaWeb.Minute).AddSeconds(-fechaWeb.Second)
-                End Using
+                Try
+                    Using response As HttpWebResponse = request.GetResponse
+                        fechaWeb = CDate2(response.Headers("Last-Modified"))
+                        fechaWeb = fechaWeb.AddMinutes(-fechaWeb.Minute).AddSeconds(-fechaWeb.Second)
+                    End Using
+                Catch ex As WebException
+                    MostrarMensaje(ex.Message)
+                End Try
 
                 Dim curFile As FileInfo = New FileInfo(Assembly.GetExecutingAssembly.Location)
                 fechaLocal = curFile.LastWriteTime

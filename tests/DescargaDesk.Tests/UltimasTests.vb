@@ -44,4 +44,28 @@ Public Class ActualizacionTests
             End Using
         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SitioDeActualizacionConErrorSigueAlLogin()
+        HiloUI.Ejecutar(Sub()
+            Dim archivo = Path.Combine(servidor.Datos, "update", "descargadeskFL.exe")
+            File.Move(archivo, archivo & ".bak")
+            Try
+                Dim dlg = servidor.Dialogo(), login As Boolean
+                dlg.AlAbrir = Sub(f)
+                                  If TypeOf f IsNot frmLogin Then Return
+                                  login = True : f.DialogResult = DialogResult.Cancel
+                              End Sub
+                Using frm As New frmMain
+                    frm.Show()
+                    ' El sitio responde 404: se muestra su mensaje y el login se abre igual.
+                    Assert.True(Dialogos.Esperar(Function() login AndAlso (frm.IsDisposed OrElse Not frm.Visible), 60), String.Join("|", dlg.Mensajes))
+                    Assert.True(dlg.Recibido("404"), String.Join("|", dlg.Mensajes))
+                End Using
+                dlg.AlAbrir = Nothing
+            Finally
+                File.Move(archivo & ".bak", archivo)
+            End Try
+        End Sub)
+    End Sub
 End Class
