@@ -305,11 +305,11 @@ Public Class frmMain
 
     Private Sub bgwDescarga_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwDescarga.DoWork
         Try
-            Dim VersionSel As String = cmbVersion.SelectedValue
-            Dim UUIDs As List(Of Registro) = ObtenerUUIDsSeleccionados()
+            Dim VersionSel As String = Me.Invoke(New Func(Of Object)(Function() cmbVersion.SelectedValue))
+            Dim UUIDs As List(Of Registro) = Me.Invoke(New Func(Of List(Of Registro))(AddressOf ObtenerUUIDsSeleccionados))
             totalRegistrosSeleccionados = UUIDs.Count
 
-            lblStatus.Text = "Iniciando..."
+            Me.Invoke(New MainDelegado(Sub() lblStatus.Text = "Iniciando..."))
 
             If (UUIDs.Count = 0) Then
                 Throw New Exception("Seleccione uno o más registros a procesar.")
@@ -335,7 +335,7 @@ Public Class frmMain
                             If .OperacionExitosa Then
                                 If Guardar(oRegistro.UUID, .XML, TipoArchivo.PDF, If(oRegistro.Estatus, 0, 1), If(.Addenda, String.Empty), VersionSel) Then
                                     bgwDescarga.ReportProgress(1)
-                                    lblStatus.Text = oRegistro.UUID & " - PDF guardado correctamente."
+                                    Me.Invoke(New MainDelegado(Sub() lblStatus.Text = oRegistro.UUID & " - PDF guardado correctamente."))
                                 End If
                             Else
                                 MostrarMensaje(.ErrorGeneral & " - " & .ErrorDetallado)
@@ -361,7 +361,7 @@ Public Class frmMain
                             If .OperacionExitosa Then
                                 If Guardar(oRegistro.UUID, .XML, TipoArchivo.XML, False, String.Empty, VersionSel) Then
                                     bgwDescarga.ReportProgress(1)
-                                    lblStatus.Text = oRegistro.UUID & " - XML guardado correctamente."
+                                    Me.Invoke(New MainDelegado(Sub() lblStatus.Text = oRegistro.UUID & " - XML guardado correctamente."))
                                 End If
                             Else
                                 MostrarMensaje(.ErrorGeneral & " - " & .ErrorDetallado)
@@ -388,7 +388,7 @@ Public Class frmMain
                             If .OperacionExitosa Then
                                 If Guardar(oRegistro.UUID, .XML, TipoArchivo.AcuseEnvio, False, String.Empty, VersionSel) Then
                                     bgwDescarga.ReportProgress(1)
-                                    lblStatus.Text = oRegistro.UUID & " - XML guardado correctamente."
+                                    Me.Invoke(New MainDelegado(Sub() lblStatus.Text = oRegistro.UUID & " - XML guardado correctamente."))
                                 End If
                             Else
                                 MostrarMensaje(.ErrorGeneral & " - " & .ErrorDetallado)
@@ -417,7 +417,7 @@ Public Class frmMain
                             If .OperacionExitosa Then
                                 If Guardar(oRegistro.UUID, .XML, TipoArchivo.AcuseCancelacion, False, String.Empty, VersionSel) Then
                                     bgwDescarga.ReportProgress(1)
-                                    lblStatus.Text = oRegistro.UUID & " - XML guardado correctamente."
+                                    Me.Invoke(New MainDelegado(Sub() lblStatus.Text = oRegistro.UUID & " - XML guardado correctamente."))
                                 End If
                             Else
                                 existMsg = True
@@ -431,12 +431,12 @@ Public Class frmMain
             End Select
 
             If (Me.Invoke(New Func(Of Integer)(Function() pbStatus.Value)) > 0) Then
-                If (MessageBox.Show("Operación realizada, ¿Mostrar en carpeta?",
+                If (Me.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show("Operación realizada, ¿Mostrar en carpeta?",
                                     "¡Notificación!",
                                     MessageBoxButtons.YesNo,
                                     MessageBoxIcon.Question,
                                     MessageBoxDefaultButton.Button1,
-                                    MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes) Then
+                                    MessageBoxOptions.DefaultDesktopOnly))) = Windows.Forms.DialogResult.Yes) Then
                     Select Case e.Argument
                         Case TipoArchivo.XML
                             Process.Start("explorer.exe", XMLDir.Replace("\"c, IO.Path.DirectorySeparatorChar))
@@ -480,7 +480,7 @@ Public Class frmMain
     Private Sub bgwReporte_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwReporte.DoWork
         Try
             sw.Start()
-            Dim VersionSel As String = cmbVersion.SelectedValue
+            Dim VersionSel As String = Me.Invoke(New Func(Of Object)(Function() cmbVersion.SelectedValue))
             Dim sb As New StringBuilder()
             With sb
                 Dim registros As List(Of Registro) = e.Argument
@@ -597,12 +597,12 @@ Public Class frmMain
                     Case Else
                 End Select
 
-                If (MessageBox.Show("Operación realizada, ¿Mostrar en carpeta?",
+                If (Me.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show("Operación realizada, ¿Mostrar en carpeta?",
                                    "¡Notificación!",
                                    MessageBoxButtons.YesNo,
                                    MessageBoxIcon.Question,
                                    MessageBoxDefaultButton.Button1,
-                                   MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes) Then
+                                   MessageBoxOptions.DefaultDesktopOnly))) = Windows.Forms.DialogResult.Yes) Then
                     Process.Start("explorer.exe", ReporteDir.Replace("\"c, IO.Path.DirectorySeparatorChar))
                 End If
             End With
@@ -783,7 +783,7 @@ Public Class frmMain
                     nombreArchivo = GenerarNombreArchivoDesdeXML(infoArchivo, nombreArchivo)
 
                     If (oRespuestaSucursalInfo Is Nothing) Then
-                        oRespuestaSucursalInfo = oSrvDesk.ObtenerPlantillaPDFYLogoPorSucursal(oCredencialesDesk, cmbSucursal.SelectedValue)
+                        oRespuestaSucursalInfo = oSrvDesk.ObtenerPlantillaPDFYLogoPorSucursal(oCredencialesDesk, Me.Invoke(New Func(Of Object)(Function() cmbSucursal.SelectedValue)))
                     End If
 
                     'Generando Nuevas Plantillas Versión 3.3
@@ -865,7 +865,7 @@ Public Class frmMain
                     nombreArchivo = GenerarNombreArchivoDesdeXML(infoArchivo, nombreArchivo)
 
                     If (oRespuestaSucursalInfo Is Nothing) Then
-                        oRespuestaSucursalInfo = oSrvDesk.ObtenerPlantillaPDFYLogoPorSucursal(oCredencialesDesk, cmbSucursal.SelectedValue)
+                        oRespuestaSucursalInfo = oSrvDesk.ObtenerPlantillaPDFYLogoPorSucursal(oCredencialesDesk, Me.Invoke(New Func(Of Object)(Function() cmbSucursal.SelectedValue)))
                     End If
 
                     Dim c40 As Comprobante40 = Comprobante40.LoadFromBytes(infoArchivo, DatosAddenda)

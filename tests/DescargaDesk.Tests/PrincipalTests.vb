@@ -117,10 +117,17 @@ Public Class PrincipalTests
     Public Sub DescargaXMLDeLasFilasMarcadasConSuNombre()
         HiloUI.Ejecutar(Sub()
             Dim dir = Carpeta("RutaXML")
-            Dim frm = servidor.Sesion()
+            Dim frm = servidor.Sesion(), dlg = servidor.Dlg
             Filtrar(frm, New Date(2024, 3, 1), New Date(2024, 3, 31), "4.0")
             Marcar(frm, A101, A111)
-            frm.btnXML.PerformClick() : Esperar(frm)
+            ' El trabajo toca la ventana solo por Invoke: con la verificación activa, otro acceso lanza excepción.
+            Control.CheckForIllegalCrossThreadCalls = True
+            Try
+                frm.btnXML.PerformClick() : Esperar(frm)
+            Finally
+                Control.CheckForIllegalCrossThreadCalls = False
+            End Try
+            Assert.Equal({"Operación realizada, ¿Mostrar en carpeta?"}, dlg.Mensajes)
             Assert.Equal({"A101_" & A101 & ".xml", "A111_" & A111 & ".xml"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
         End Sub)
     End Sub
