@@ -220,9 +220,11 @@ Imports CALNOFEN.DescargaDesk.CFDI3_3
     Public Function GetXml() As String
         Try
             ' The xsi prefix is always declared because the schemaLocation attribute below lives
-            ' in the XMLSchema-instance namespace.
+            ' in the XMLSchema-instance namespace. The retenciones prefix names the elements, as
+            ' the stamp step below looks them up.
             Dim namespaces As XmlSerializerNamespaces = New XmlSerializerNamespaces()
             With namespaces
+                .Add("retenciones", "http://www.sat.gob.mx/esquemas/retencionpago/1")
                 .Add("xsi", "http://www.w3.org/2001/XMLSchema-instance")
             End With
             If Me.Complemento IsNot Nothing Then
