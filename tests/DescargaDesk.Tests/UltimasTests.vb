@@ -62,8 +62,8 @@ Public Class ActualizacionTests
                     Assert.True(Dialogos.Esperar(Function() login AndAlso (frm.IsDisposed OrElse Not frm.Visible), 60), String.Join("|", dlg.Mensajes))
                     Assert.True(dlg.Recibido("404"), String.Join("|", dlg.Mensajes))
                 End Using
-                dlg.AlAbrir = Nothing
             Finally
+                servidor.Dlg.AlAbrir = Nothing
                 File.Move(archivo & ".bak", archivo)
             End Try
         End Sub)
